@@ -6,7 +6,6 @@ Imports System.Drawing.FontStyle
 Imports System.Xml
 Imports System.Text
 Imports Scripting
-Imports MC_Exam_Maker_Suite.clsMCQuiz
 Imports MC_Exam_Maker_Suite.mdlGlobals
 
 

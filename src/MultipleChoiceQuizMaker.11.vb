@@ -362,7 +362,7 @@ Carryon:
                 If InStr(System.Environment.OSVersion.ToString(), "7.") <> 0 Then
                     Newform = New NewMediaForm
                 Else
-                    Newform = New MediaForm
+                    Newform = New NewMediaForm
                 End If
                 MEDIncluded = False
                 Application.DoEvents()
@@ -389,7 +389,7 @@ Carryon:
         Else
             Try
                 Dim Newform As Object
-                Newform = New MediaForm
+                Newform = New NewMediaForm
                 MEDIncluded = False
                 Application.DoEvents()
                 Newform.ShowDialog()

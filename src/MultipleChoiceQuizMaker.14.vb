@@ -30,7 +30,7 @@ Partial Public Class MultipleChoiceQuizMaker
                     FeedBack = False
                     ' This combination counts as no choice made, and the dialog is shown again
                     ' until the author picks something else.
-                    If DataSelection.RadioButton1.Checked = True And _
+                    If DataSelection.RadioButton3.Checked = True And _
                     DataSelection.RadioButton6.Checked = True And _
                     DataSelection.RadioButton9.Checked = True And _
                     DataSelection.RadioButton12.Checked = True And _

@@ -6,11 +6,13 @@ Imports MC_Exam_Maker_Suite.WebBrowsre
 Partial Public Class MultipleChoiceQuizMaker
     Inherits BaseForm
 
-    Private Sub MultipleChoiceQuizMaker_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub MultipleChoiceQuizMaker_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler System.Net.NetworkInformation.NetworkChange.NetworkAvailabilityChanged, netAvailHandler
+        RemoveHandler System.Net.NetworkInformation.NetworkChange.NetworkAddressChanged, addressChangeHandler
 
     End Sub
 
-    Private Sub MultipleChoiceQuizMaker_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub MultipleChoiceQuizMaker_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             'save user preference settings...
 
@@ -56,10 +58,10 @@ Partial Public Class MultipleChoiceQuizMaker
         NewQuizStart = 0
     End Sub
 
-    Private Sub MultipleChoiceQuizMaker_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MultipleChoiceQuizMaker_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
     End Sub
 
-    Private Sub MultipleChoiceQuizMaker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MultipleChoiceQuizMaker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If (ShowAutoUpdateReminder = True) And My.Settings.ShowUpdateMessage AndAlso RegisteredUser = True Then
             UpdateNetworkInfo()
             ShowAutoUpdateReminder = False
@@ -97,6 +99,8 @@ Partial Public Class MultipleChoiceQuizMaker
         End If
         NotYet = False
         MCQuizObj = New clsMCQuiz()
+        m_LocationLabel = New Point(5, 0)
+        m_LocationTextBox = New Point(110, 0)
         ' Five answer rows are created up front. The sixth and seventh come from AddAnswerButton.
         AddAnswer()
         AddAnswer()

@@ -6,7 +6,6 @@ Imports MC_Exam_Maker_Suite.mdlFileAccess
 Partial Public Class MultipleChoiceQuizMaker
     Inherits BaseForm
 
-    Private Const FormTitle As String = "Brightfield Labs - Multiple Choice Quiz Maker"
 
 
     Public Overrides Sub DeleteQuestionButton()

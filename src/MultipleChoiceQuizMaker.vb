@@ -58,6 +58,15 @@ Partial Public Class MultipleChoiceQuizMaker
     Private netAvailHandler As System.Net.NetworkInformation.NetworkAvailabilityChangedEventHandler
 #End Region
 
+    Public Sub New()
+        InitializeComponent()
+        pingHandler = AddressOf p_PingCompleted
+        netAvailHandler = AddressOf NetworkChange_NetworkAvailabilityChanged
+        addressChangeHandler = AddressOf NetworkChange_NetworkAddressChanged
+        AddHandler NetworkChange.NetworkAvailabilityChanged, netAvailHandler
+        AddHandler NetworkChange.NetworkAddressChanged, addressChangeHandler
+    End Sub
+
     ''' <summary>
     ''' Assigning a different control to a WithEvents field moves its Handles-clause handlers to
     ''' that control. Setting it to Nothing detaches them.

@@ -157,7 +157,7 @@ ICE:
         newExtension = Replace(newExtension, " ", "_")
         newFileName = newExtension
 
-        DosPos = InStr(newFileName, ".")
+        DosPos = InStr(newFileName & ".", ".")
         newExtension = Mid(newFileName, DosPos + 1, Len(newFileName))
         newFileName = Mid(newFileName, 1, DosPos - 1)
         NewStillFileName = newFileName
@@ -413,7 +413,7 @@ ICE:
         ' The first dot splits the name, and both parts are rejoined, so the still is the media
         ' name plus ".jpg". For example, "My Clip.avi" becomes "My_Clip.avi" with DosPos 8 and the
         ' still "My_Clip.avi.jpg".
-        DosPos = InStr(newFileName, ".")
+        DosPos = InStr(newFileName & ".", ".")
         newExtension = Mid(newFileName, DosPos + 1, Len(newFileName))
         newFileName = Mid(newFileName, 1, DosPos - 1)
         NewStillFileName = newFileName

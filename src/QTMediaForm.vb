@@ -130,7 +130,7 @@ UserCancelsDialog:
         TmpvalidFileName = validNameFileName
         ' Builds the thumbnail name from the first dot. For example, "My Clip.mov" becomes
         ' "My_Clip" and "mov", and is saved as "My_Clip.mov.jpg".
-        i = InStr(TmpvalidFileName, ".")
+        i = InStr(TmpvalidFileName & ".", ".")
         movieextension = Mid(TmpvalidFileName, i + 1, Len(TmpvalidFileName))
         TmpvalidFileName = Mid(TmpvalidFileName, 1, i - 1)
         validExtFileName = TmpvalidFileName

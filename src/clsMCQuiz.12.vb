@@ -136,7 +136,7 @@ Partial Public Class clsMCQuiz
             Writer.WriteElementString(m_XMLTimeAllowed, m_TimeAllowed)
             Writer.WriteElementString(m_XMLTimeout, CStr(m_Timeout))
             Writer.WriteElementString(m_XMLUserPassword, UserPasswordBackup)
-            Writer.WriteElementString(m_XMLSolroRen, CStr(m_SolroRen))
+            Writer.WriteElementString(m_XMLMelsalinMailer, CStr(m_MelsalinMailer))
             Writer.WriteElementString(m_XMLTaskManager, CStr(m_TaskManager))
             Writer.WriteElementString(m_XMLRelocate, CStr(m_Relocate))
             Writer.WriteElementString(m_XMLRelocateLocation, m_RelocateLocation)

@@ -1,4 +1,4 @@
-Imports MC_Exam_Maker_Suite.mdlIQuiz.IMCQuiz
+Imports MC_Exam_Maker_Suite.mdlIQuiz
 
 
 Partial Public Class clsMCQuiz

@@ -89,7 +89,7 @@ Partial Public Class clsMCQuiz : Implements mdlIQuiz.IMCQuiz
             QuestionExplanation = Nothing
         End If
         If Not AnsTips Is Nothing Then
-            ReDim AnsTips(-1)
+            ReDim AnsTips(-1, -1)
             AnsTips = Nothing
         End If
         If Not MultiAnswers Is Nothing Then

@@ -1,4 +1,4 @@
-Imports mdlIQuiz.IMCQuiz
+﻿Imports mdlIQuiz.IMCQuiz
 Partial Public Class clsMCQuiz
     Implements mdlIQuiz.IMCQuiz
 
@@ -345,10 +345,9 @@ Err_Handler:
     ''' <value>a structure containing the properties for the quiz property</value>
     ''' <returns>a structure containing the properties for the quiz property</returns>
     ''' <remarks></remarks>
-    Private Property Images(ByVal QuestionIndex As Integer) As structPicture Implements IMCQuiz.Images
+    Public Property Image(ByVal QuestionIndex As Integer) As structPicture Implements IMCQuiz.Images
         Get
-            ' This property is declared Private, so it can only be reached through an IMCQuiz
-            ' reference. A question with no image, or any index when m_Images is Nothing or too
+            ' A question with no image, or any index when m_Images is Nothing or too
             ' short, reads back as a default structPicture instead of raising an error.
             Dim NullObject As New structPicture
             If m_Images Is Nothing Then

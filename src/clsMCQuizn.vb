@@ -101,9 +101,10 @@ Partial Public Class clsMCQuiz
         Dim files() As IO.FileInfo = di.GetFiles()
 
         ' An empty folder yields a zero-length array from ReDim (-1).
-        ReDim getFilesFromDir(files.Length - 1)
+        Dim found() As IO.FileInfo
+        ReDim found(files.Length - 1)
         For i = 0 To files.Length - 1
-            getFilesFromDir(i) = files(i)
+            found(i) = files(i)
         Next
 
         Dim dirs() As IO.DirectoryInfo = di.GetDirectories()
@@ -111,12 +112,13 @@ Partial Public Class clsMCQuiz
             Dim file2() As IO.FileInfo = getFilesFromDir(dirs(i).FullName)
             ' t is where the subfolder's files start. For example, 3 files plus 2 from a subfolder
             ' grow the array to 5, and the new ones fill slots 3 and 4.
-            t = getFilesFromDir.Length
-            ReDim Preserve getFilesFromDir(getFilesFromDir.Length + file2.Length - 1)
+            t = found.Length
+            ReDim Preserve found(found.Length + file2.Length - 1)
             For y = 0 To file2.Length - 1
-                getFilesFromDir(y + t) = file2(y)
+                found(y + t) = file2(y)
             Next
         Next
+        Return found
     End Function
     Public Function RemoveWriteProtection() As Boolean Implements mdlIQuiz.IMCQuiz.RemoveWriteProtection
         Dim strFile As String

@@ -138,7 +138,7 @@ Err_Handler1:
         sName = Replace(sName, " ", "_")
         sName = Replace(sName, "'", "")
         Dim i As Integer
-        i = InStr(sName, ".")
+        i = InStr(sName & ".", ".")
         ' The split is at the first dot, so "My Movie.swf" and "a.b.swf" both keep their full
         ' names and the preview becomes "My_Movie.swf.jpg" or "a.b.swf.jpg".
         fileExt = Mid(sName, i + 1, Len(sName))
