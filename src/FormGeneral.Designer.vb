@@ -19,8 +19,6 @@ Partial Class FormGeneral
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Label1 = New System.Windows.Forms.Label
-        Me.Button3 = New System.Windows.Forms.Button
-        Me.Button4 = New System.Windows.Forms.Button
         Me.RichTextBox1 = New System.Windows.Forms.RichTextBox
         Me.Box = New System.Windows.Forms.RichTextBox
         Me.CheckBox1 = New System.Windows.Forms.CheckBox
@@ -36,41 +34,20 @@ Partial Class FormGeneral
         Me.Label1.Text = "These instructions are shown to the participant before the test. Leave the box empty to use the built-in instructions."
         Me.Label1.Name = "Label1"
         '
-        'Button3
-        '
-        Me.Button3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
-        Me.Button3.Location = New System.Drawing.Point(12, 48)
-        Me.Button3.Size = New System.Drawing.Size(30, 24)
-        Me.Button3.TabIndex = 1
-        Me.Button3.Text = "B"
-        Me.Button3.UseVisualStyleBackColor = True
-        Me.Button3.Name = "Button3"
-        '
-        'Button4
-        '
-        Me.Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Italic)
-        Me.Button4.Location = New System.Drawing.Point(46, 48)
-        Me.Button4.Size = New System.Drawing.Size(30, 24)
-        Me.Button4.TabIndex = 2
-        Me.Button4.Text = "I"
-        Me.Button4.UseVisualStyleBackColor = True
-        Me.Button4.Name = "Button4"
-        '
         'RichTextBox1
         '
         Me.RichTextBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.RichTextBox1.HideSelection = False
-        Me.RichTextBox1.Location = New System.Drawing.Point(12, 78)
-        Me.RichTextBox1.Size = New System.Drawing.Size(560, 270)
-        Me.RichTextBox1.TabIndex = 3
+        Me.RichTextBox1.Location = New System.Drawing.Point(12, 48)
+        Me.RichTextBox1.Size = New System.Drawing.Size(560, 300)
+        Me.RichTextBox1.TabIndex = 1
         Me.RichTextBox1.Text = ""
         Me.RichTextBox1.Name = "RichTextBox1"
         '
         'Box
         '
-        Me.Box.Location = New System.Drawing.Point(12, 78)
+        Me.Box.Location = New System.Drawing.Point(12, 48)
         Me.Box.Size = New System.Drawing.Size(100, 50)
-        Me.Box.TabIndex = 7
+        Me.Box.TabIndex = 5
         Me.Box.Visible = False
         Me.Box.Name = "Box"
         '
@@ -79,7 +56,7 @@ Partial Class FormGeneral
         Me.CheckBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.CheckBox1.Location = New System.Drawing.Point(12, 356)
         Me.CheckBox1.Size = New System.Drawing.Size(400, 20)
-        Me.CheckBox1.TabIndex = 4
+        Me.CheckBox1.TabIndex = 2
         Me.CheckBox1.Text = "Show these instructions before the test starts"
         Me.CheckBox1.UseVisualStyleBackColor = True
         Me.CheckBox1.Name = "CheckBox1"
@@ -89,7 +66,7 @@ Partial Class FormGeneral
         Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.Button1.Location = New System.Drawing.Point(372, 384)
         Me.Button1.Size = New System.Drawing.Size(95, 25)
-        Me.Button1.TabIndex = 5
+        Me.Button1.TabIndex = 3
         Me.Button1.Text = "OK"
         Me.Button1.UseVisualStyleBackColor = True
         Me.Button1.Name = "Button1"
@@ -100,7 +77,7 @@ Partial Class FormGeneral
         Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Button2.Location = New System.Drawing.Point(477, 384)
         Me.Button2.Size = New System.Drawing.Size(95, 25)
-        Me.Button2.TabIndex = 6
+        Me.Button2.TabIndex = 4
         Me.Button2.Text = "Cancel"
         Me.Button2.UseVisualStyleBackColor = True
         Me.Button2.Name = "Button2"
@@ -120,8 +97,6 @@ Partial Class FormGeneral
         Me.Controls.Add(Me.CheckBox1)
         Me.Controls.Add(Me.Box)
         Me.Controls.Add(Me.RichTextBox1)
-        Me.Controls.Add(Me.Button4)
-        Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.Label1)
         Me.Name = "FormGeneral"
         Me.ResumeLayout(False)
@@ -129,8 +104,6 @@ Partial Class FormGeneral
 
     End Sub
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Button3 As System.Windows.Forms.Button
-    Friend WithEvents Button4 As System.Windows.Forms.Button
     Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
     Friend WithEvents Box As System.Windows.Forms.RichTextBox
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox

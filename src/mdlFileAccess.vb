@@ -1688,6 +1688,7 @@ all_done:
             ' the quotes are then removed. Example: in "\"c:\apps\web.exe\" -url \"%1\"" the
             ' ".exe" starts at position 13, so Left keeps 16 characters, giving "c:\apps\web.exe".
             x = Replace(Left(x, (InStrRev(x, ".exe") + 3)), Chr(34), "")
+            DefaultBrowser = x
 
         Catch
 
