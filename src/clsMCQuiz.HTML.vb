@@ -250,7 +250,7 @@ NoPage:
         Dim Failed As String = "//<!--TEXT#74-->"
         Dim SendLabel As String = "//<!--TEXT#70-->"
         If SaveOption = 5 Then
-            s &= "//<!--TEXT#69--> <input type='text' name='QA' value='//<!--TEXT#70-->'><br>" & vbCrLf & _
+            s &= "//<!--TEXT#69--> <input type='text' name='QA' placeholder='//<!--TEXT#70-->'><br>" & vbCrLf & _
                  "//<!--TEXT#71--> <input type='text' name='HL'><br>" & vbCrLf & _
                  "//<!--TEXT#72--> <input type='text' name='UN'><br>" & vbCrLf & _
                  "//<!--TEXT#73--> <input type='password' name='PW'><br>" & vbCrLf & _
@@ -260,7 +260,7 @@ NoPage:
             Failed = "//<!--TEXT#89-->"
             SendLabel = "//<!--TEXT#76-->"
         Else
-            s &= "<input type='text' name='QA' value='//<!--TEXT#69-->'><br>" & vbCrLf
+            s &= "<input type='text' name='QA' placeholder='//<!--TEXT#69-->'><br>" & vbCrLf
         End If
         s &= "<input type='hidden' name='QN'><input type='hidden' name='QT'>" & vbCrLf & _
              "<input type='button' value='" & SendLabel & "' onClick='sendPHP();'></form>" & vbCrLf & _

@@ -1149,7 +1149,7 @@ all_done:
         If InStr(FileName, "bkground") Then
 
             Try
-                image.Save(UserProjectsFolder & "\Resources\Images\" & FileName)
+                image.Save(UserProjectsFolder & "/Resources/Images/" & FileName)
             Catch
 
             End Try
@@ -1190,167 +1190,167 @@ all_done:
         ' Save errors are not caught here, so one failing image stops the rest of this function.
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\correct.gif") = False Then
             Dim image As Bitmap = My.Resources.correct
-            image.Save(UserProjectsFolder & "\Resources\Images\correct.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/correct.gif")
         End If
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\incorrect.gif") = False Then
             Dim image As Bitmap = My.Resources.incorrect
-            image.Save(UserProjectsFolder & "\Resources\Images\incorrect.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/incorrect.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\arrow1.gif") = False Then
             Dim image As Bitmap = My.Resources.arrow1
-            image.Save(UserProjectsFolder & "\Resources\Images\arrow1.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/arrow1.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\answer.gif") = False Then
             Dim image As Bitmap = My.Resources.answer
-            image.Save(UserProjectsFolder & "\Resources\Images\answer.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/answer.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\f.gif") = False Then
             Dim image As Bitmap = My.Resources.f
-            image.Save(UserProjectsFolder & "\Resources\Images\f.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/f.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\info.gif") = False Then
             Dim image As Bitmap = My.Resources.info
-            image.Save(UserProjectsFolder & "\Resources\Images\info.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/info.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\missing.gif") = False Then
             Dim image As Bitmap = My.Resources.missing
-            image.Save(UserProjectsFolder & "\Resources\Images\missing.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/missing.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\scroller_up.gif") = False Then
             Dim image As Bitmap = My.Resources.scroller_up
-            image.Save(UserProjectsFolder & "\Resources\Images\scroller_up.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/scroller_up.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\scroller_up_button.gif") = False Then
             Dim image As Bitmap = My.Resources.scroller_up_button
-            image.Save(UserProjectsFolder & "\Resources\Images\scroller_up_button.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/scroller_up_button.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\scroller_down.gif") = False Then
             Dim image As Bitmap = My.Resources.scroller_down
-            image.Save(UserProjectsFolder & "\Resources\Images\scroller_down.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/scroller_down.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\scroller_down_button.gif") = False Then
             Dim image As Bitmap = My.Resources.scroller_down_button
-            image.Save(UserProjectsFolder & "\Resources\Images\scroller_down_button.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/scroller_down_button.gif")
         End If
 
         'Save all flag images here if they don't already exist
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\malta.gif") = False Then
             Dim image As Bitmap = My.Resources.malta
-            image.Save(UserProjectsFolder & "\Resources\Images\malta.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/malta.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\mexico.gif") = False Then
             Dim image As Bitmap = My.Resources.mexico
-            image.Save(UserProjectsFolder & "\Resources\Images\mexico.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/mexico.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\monaco.gif") = False Then
             Dim image As Bitmap = My.Resources.monaco
-            image.Save(UserProjectsFolder & "\Resources\Images\monaco.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/monaco.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\nepal.gif") = False Then
             Dim image As Bitmap = My.Resources.nepal
-            image.Save(UserProjectsFolder & "\Resources\Images\nepal.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/nepal.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\newzeal.gif") = False Then
             Dim image As Bitmap = My.Resources.newzeal
-            image.Save(UserProjectsFolder & "\Resources\Images\newzeal.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/newzeal.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\norway.gif") = False Then
             Dim image As Bitmap = My.Resources.norway
-            image.Save(UserProjectsFolder & "\Resources\Images\norway.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/norway.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\portugal.gif") = False Then
             Dim image As Bitmap = My.Resources.portugal
-            image.Save(UserProjectsFolder & "\Resources\Images\portugal.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/portugal.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\russia.gif") = False Then
             Dim image As Bitmap = My.Resources.russia
-            image.Save(UserProjectsFolder & "\Resources\Images\russia.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/russia.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\safrica.gif") = False Then
             Dim image As Bitmap = My.Resources.safrica
-            image.Save(UserProjectsFolder & "\Resources\Images\safrica.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/safrica.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\seychell.gif") = False Then
             Dim image As Bitmap = My.Resources.seychell
-            image.Save(UserProjectsFolder & "\Resources\Images\seychell.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/seychell.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\tunisia.gif") = False Then
             Dim image As Bitmap = My.Resources.tunisia
-            image.Save(UserProjectsFolder & "\Resources\Images\tunisia.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/tunisia.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\un.gif") = False Then
             Dim image As Bitmap = My.Resources.un
-            image.Save(UserProjectsFolder & "\Resources\Images\un.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/un.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\vatican.gif") = False Then
             Dim image As Bitmap = My.Resources.vatican
-            image.Save(UserProjectsFolder & "\Resources\Images\vatican.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/vatican.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\vietnam.gif") = False Then
             Dim image As Bitmap = My.Resources.vietnam
-            image.Save(UserProjectsFolder & "\Resources\Images\vietnam.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/vietnam.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\zimbabwe.gif") = False Then
             Dim image As Bitmap = My.Resources.zimbabwe
-            image.Save(UserProjectsFolder & "\Resources\Images\zimbabwe.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/zimbabwe.gif")
         End If
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\bkground25.gif") = False Then
             Dim image As Bitmap = My.Resources.bkground25
-            image.Save(UserProjectsFolder & "\Resources\Images\bkground25.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/bkground25.gif")
         End If
 
 
         If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\Resources\Images\seal.gif") = False Then
             Dim image As Bitmap = My.Resources.seal
-            image.Save(UserProjectsFolder & "\Resources\Images\seal.gif")
+            image.Save(UserProjectsFolder & "/Resources/Images/seal.gif")
         End If
 
 
@@ -1712,7 +1712,7 @@ all_done:
 
             ' Use missing image
             sFile = UserProjectsFolder & "\Resources\Images\missing.gif"
-            Return Image.FromFile(UserProjectsFolder & "\Resources\Images\missing.gif")
+            Return Image.FromFile(UserProjectsFolder & "/Resources/Images/missing.gif")
         End If
 
         ' Is file open or in use?
@@ -1722,7 +1722,7 @@ all_done:
             ' The file is in use or open so leave with the missing image!
             ' Use missing image
             sFile = UserProjectsFolder & "\Resources\Images\missing.gif"
-            Return Image.FromFile(UserProjectsFolder & "\Resources\Images\missing.gif")
+            Return Image.FromFile(UserProjectsFolder & "/Resources/Images/missing.gif")
         End If
 
         ' Read image in from file

@@ -1,8 +1,9 @@
 #!/usr/bin/env bash
-# Builds the program and its tests, then runs the tests with xunit's console runner under Mono in Xvfb.
+# Builds the program and its tests, then runs the tests with xunit's console runner under Mono in
+# Xvfb. The runner is copied beside the program, so that the program's start-up folder is its own.
 set -e
 cd "$(dirname "$0")"
 dotnet build -nologo -v q MCExamMakerSuite.Tests.vbproj -o bin/out
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* bin/out/
 export MONO_IOMAP=all HOME="$(mktemp -d)"
-xvfb-run -a mono "$runner" bin/out/MCExamMakerSuite.Tests.dll -noshadow -parallel none
+xvfb-run -a mono bin/out/xunit.console.exe bin/out/MCExamMakerSuite.Tests.dll -noshadow -parallel none
