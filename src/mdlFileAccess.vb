@@ -138,8 +138,8 @@ Module mdlFileAccess
                         My.Settings.UserCustomProjectsFolder = False
                         My.Settings.Save()
                         'We also want ot reset any custom locations to the intial folder (in users my documents folder
-                        UserProjectsFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\My Quizzes"
-                        UserTempFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\My Quizzes\Resources\Temp"
+                        UserProjectsFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/My Quizzes"
+                        UserTempFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/My Quizzes/Resources/Temp"
                         Exit Do
                     End If
 

@@ -149,8 +149,8 @@ Public Module mdlGlobals
         End If
 
         LangChoiceInterface = LangChoice
-        UserProjectsFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\My Quizzes"
-        UserTempFolder = UserProjectsFolder & "\Resources\Temp"
+        UserProjectsFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/My Quizzes"
+        UserTempFolder = UserProjectsFolder & "/Resources/Temp"
         CommonApplicationFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
         ResourcesManager = New System.Resources.ResourceManager("MC_Exam_Maker_Suite.Resources", GetType(mdlGlobals).Assembly)
 
