@@ -40,6 +40,7 @@ Public Class MELSALINViewer
 
         Me.Browser1.Multiselect = False
         Me.Browser1.StartUpDirectory = ImageViewer.ExpTree.StartDir.MyPictures
+        Me.Browser1.SelectedComboItem = New ImageViewer.ExpComboItem With {.Path = tempDirectory}
         Me.Browser1.View = ImageViewer.ExpListView.Details
         SetColumnText()
     End Sub
@@ -429,7 +430,7 @@ Public Class MELSALINViewer
         Try
 
             ' The converted copy always gets a ".jpeg" extension, whatever the source type was.
-            Dim Filename As String = UserProjectsFolder & "\Resources\Images\" & System.IO.Path.GetFileNameWithoutExtension(Me.Label1.Text) & ".jpeg"
+            Dim Filename As String = UserProjectsFolder & "/Resources/Images/" & System.IO.Path.GetFileNameWithoutExtension(Me.Label1.Text) & ".jpeg"
 
             ConvertImage(Me.Label1.Text, System.Drawing.Imaging.ImageFormat.Jpeg, Filename)
             Me.SelectedThumbnail = Filename

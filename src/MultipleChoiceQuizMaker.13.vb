@@ -581,7 +581,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 'Read in the distant version file ...
                 Dim TheWebClient As New WebClient
                 ' The version file is expected to be '|'-separated with the version in the third
-                ' field (index 2). It is compared as text against Application.ProductVersion. A
+                ' field (index 2). It is compared as a version against the program's own. A
                 ' file with fewer than three fields throws, and the catch below ends the check
                 ' without any message.
                 Dim sReader As New StreamReader(TheWebClient.OpenRead(tmpDownloadSite))
@@ -594,13 +594,13 @@ Partial Public Class MultipleChoiceQuizMaker
                     'split the distant version file up into the individual lines
                     Dim versionArray() As String = Split(versionString, "|")
                     'Interupt the user IF they have an old version of the software running.
-                    If versionArray(2) <= Application.ProductVersion Then
+                    If New Version(versionArray(2)) <= My.Application.Info.Version Then
                         'up to date
                         tmpStrOutOfDateNotice = "No updates are at present available."
 
                         ' When up to date, the method returns without showing anything.
                         Exit Sub
-                    ElseIf versionArray(2) > Application.ProductVersion Then
+                    ElseIf New Version(versionArray(2)) > My.Application.Info.Version Then
                         'out of date
                         tmpStrOutOfDateNotice = "An update is available."
                         tmpStrNewVersionNotice = "Would you like to download it now?"

@@ -537,7 +537,7 @@ NewDoc:
                 writer.Close()
 
                 ' The copy overwrites any existing project file of that name.
-                If fso.FileExists(UserProjectsFolder + "\temp.MCQuiz") Then
+                If fso.FileExists(UserProjectsFolder + "\temp.MCQuiz") And fname <> "temp" Then
                     fso.CopyFile(UserProjectsFolder + "\temp.MCQuiz", UserProjectsFolder + "\" + fname + ".MCQuiz", True)
 
                 End If
@@ -688,7 +688,7 @@ NewDoc:
 
                     LocationPath = fso.GetBaseName(LocationPath)
                     LocationPath = UserProjectsFolder + "/" + LocationPath + ".html"
-                    fso.CopyFile(UserProjectsFolder + "/temp.html", LocationPath, True)
+                    If fname <> "temp" Then fso.CopyFile(UserProjectsFolder + "/temp.html", LocationPath, True)
 
                     If BackGroundWorkerSuccess = False Then
                         BackGroundWorkerSuccess = True
