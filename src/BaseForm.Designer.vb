@@ -81,6 +81,8 @@ Partial Class BaseForm
     Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
     Protected WithEvents MenuItemImportWizard1 As System.Windows.Forms.MenuItem
     Protected WithEvents MenuItemImportWizard2 As System.Windows.Forms.MenuItem
+    Protected WithEvents MenuItemImportWizard3 As System.Windows.Forms.MenuItem
+    Protected WithEvents MenuItemSelectedQuestions As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
     Protected WithEvents MnuEditLanguage As System.Windows.Forms.MenuItem
     Protected WithEvents MenuItemFont As System.Windows.Forms.MenuItem
@@ -167,6 +169,8 @@ Partial Class BaseForm
         Me.MenuIQuizImport = New System.Windows.Forms.MenuItem
         Me.MenuItemImportWizard1 = New System.Windows.Forms.MenuItem
         Me.MenuItemImportWizard2 = New System.Windows.Forms.MenuItem
+        Me.MenuItemImportWizard3 = New System.Windows.Forms.MenuItem
+        Me.MenuItemSelectedQuestions = New System.Windows.Forms.MenuItem
         Me.MnuIHelp = New System.Windows.Forms.MenuItem
         Me.MnuIAbout = New System.Windows.Forms.MenuItem
         Me.MnuIHelpTopic = New System.Windows.Forms.MenuItem
@@ -515,7 +519,7 @@ Partial Class BaseForm
         'MenuIQuizImport
         '
         Me.MenuIQuizImport.Index = 9
-        Me.MenuIQuizImport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemImportWizard1, Me.MenuItemImportWizard2})
+        Me.MenuIQuizImport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemImportWizard1, Me.MenuItemImportWizard2, Me.MenuItemImportWizard3, Me.MenuItemSelectedQuestions})
         Me.MenuIQuizImport.Text = "Quiz Import Wizards"
         '
         'MenuItemImportWizard1
@@ -527,6 +531,16 @@ Partial Class BaseForm
         '
         Me.MenuItemImportWizard2.Index = 1
         Me.MenuItemImportWizard2.Text = "Import Questions and Answers from Another Quiz File (*.MCQuiz)"
+        '
+        'MenuItemImportWizard3
+        '
+        Me.MenuItemImportWizard3.Index = 2
+        Me.MenuItemImportWizard3.Text = "Import Wizards: a Formatted Text File as a New Quiz, or a Question Table"
+        '
+        'MenuItemSelectedQuestions
+        '
+        Me.MenuItemSelectedQuestions.Index = 3
+        Me.MenuItemSelectedQuestions.Text = "Make a Quiz with Selected Questions"
         '
         'MnuIHelp
         '

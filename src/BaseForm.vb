@@ -467,7 +467,7 @@ Public Class BaseForm
 
     End Sub
 
-    Private Sub MenuIQuizImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuIQuizImport.Click
+    Private Sub MenuIQuizImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemImportWizard3.Click
         QuizImportButton()
     End Sub
 End Class

@@ -87,7 +87,7 @@ Partial Public Class FrmMailSubmit
                 MCQuizObj.SubmitResultsEMailAddress = Address
                 MCQuizObj.CGILocation = Trim(Replace(TextBox2.Text, Chr(34), ""))
                 My.Settings.CGILocationAddress = MCQuizObj.CGILocation
-                My.Settings.SubmitResultsCGI = Address
+                My.Settings.SubmitResultsEMailAddress = Address
             Case 3
                 DataBaseUserName = Trim(TextBox3.Text)
                 If DataBaseUserName = "" Then DataBaseUserName = DefaultUserName

@@ -422,7 +422,7 @@ add:        DataGridView1.Rows(m_SelectedRow).Cells(column).Value = ImportText
                 QuestionExplanation(UBound(QuestionExplanation)) = ""
                 'extend the answer tips array
                 If MCQuizObj.m_Question.Length = 1 Then
-                    AnsTips(0, 0) = ""
+                    ReDim AnsTips(7, 0)
                     AnsTips(1, 0) = ""
                     AnsTips(2, 0) = ""
                     AnsTips(3, 0) = ""

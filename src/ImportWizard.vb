@@ -202,10 +202,11 @@ Public Class ImportWizard
             ' Sized one past the last question index, unlike the other arrays.
             ReDim Preserve QuestionExplanation(UBound(MCQuizObj.m_Question) + 1)
             QuestionExplanation(UBound(QuestionExplanation)) = ""
+            ReDim Preserve MultiAnswers(UBound(MCQuizObj.m_Question) + 1)
 
             ' On the first question, column 0 is cleared before the resize below.
             If MCQuizObj.m_Question.Length = 1 Then
-                AnsTips(0, 0) = ""
+                ReDim AnsTips(7, 0)
                 AnsTips(1, 0) = ""
                 AnsTips(2, 0) = ""
                 AnsTips(3, 0) = ""
@@ -306,9 +307,7 @@ Public Class ImportWizard
 
         Dim result As MsgBoxResult
 
-        ' & joins the numbers into 324, which includes the YesNo button set (4) that the Yes check
-        ' below relies on.
-        result = MsgBox("Do you really want to cancel the import procedure?", 32 & 4, "Confirmation")
+        result = MsgBox("Do you really want to cancel the import procedure?", 32 + 4, "Confirmation")
 
         If result = MsgBoxResult.Yes Then
 
@@ -327,6 +326,7 @@ Public Class ImportWizard
                     ReDim Preserve MCQuizObj.m_Answers(BackupStatus)
                 End If
                 ReDim Preserve QuestionExplanation(BackupStatus)
+                ReDim Preserve MultiAnswers(BackupStatus)
                 ' Only the second dimension can be resized with Preserve.
                 ReDim Preserve AnsTips(7, BackupStatus)
                 If IsNothing(MCQuizObj.m_CorrectAnswer) = True Then
@@ -355,6 +355,15 @@ Public Class ImportWizard
                     ReDim Preserve MCQuizObj.m_Images(BackupStatus)
                 End If
 
+            Else
+                ' No quiz was open on load: the quiz is emptied again.
+                MCQuizObj.m_Question = Nothing
+                MCQuizObj.m_Answers = Nothing
+                MCQuizObj.m_CorrectAnswer = Nothing
+                MCQuizObj.m_Critical = Nothing
+                MCQuizObj.m_WrittenAnswer = Nothing
+                MCQuizObj.m_Hints = Nothing
+                MCQuizObj.m_Images = Nothing
             End If
 
             ' Set before Close. Load sets 0 and a question import sets 1.

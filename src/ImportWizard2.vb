@@ -150,8 +150,8 @@ Public Class ImportWizard2
             If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\XMLValidation.html") Then
                 My.Computer.FileSystem.DeleteFile(UserProjectsFolder & "\XMLValidation.html")
             End If
-            If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\XMLSample.jpg") Then
-                My.Computer.FileSystem.DeleteFile(UserProjectsFolder & "\XMLSample.jpg")
+            If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\XMLsample.jpg") Then
+                My.Computer.FileSystem.DeleteFile(UserProjectsFolder & "\XMLsample.jpg")
             End If
             If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\temp.xml") Then
                 My.Computer.FileSystem.DeleteFile(UserProjectsFolder & "\temp.xml")
@@ -338,14 +338,15 @@ Public Class ImportWizard2
                 ' Style tests are exact equality on the FontStyle flags, so only plain Bold, plain
                 ' Italic and Bold+Italic count here. Underlined bold or italic, like ordinary
                 ' text, is dropped and never reaches the second pass.
-                If currentStyle <> FontStyle.Bold And currentStyle <> FontStyle.Italic And currentStyle <> FontStyle.Bold + Italic And QuizTextBox.SelectedText <> Chr(10) Then
+                If currentStyle <> FontStyle.Bold And currentStyle <> FontStyle.Italic And currentStyle <> FontStyle.Bold + Italic And QuizTextBox.Text.Chars(i) <> Chr(10) Then
                     'Ignore these characters and continue search for formatting
                 Else
-                    ' Each kept character goes through the clipboard so that RichTextBox1 receives
-                    ' it with its font. Whatever the user had on the clipboard is lost.
-                    My.Computer.Clipboard.Clear()
-                    QuizTextBox.Copy()
-                    RichTextBox1.Paste()
+                    ' Each kept character is added to RichTextBox1 with its font. The characters
+                    ' are read from Text: Mono's RichTextBox selects the line feed of an empty
+                    ' line as "".
+                    RichTextBox1.Select(RichTextBox1.TextLength, 0)
+                    RichTextBox1.SelectionFont = QuizTextBox.SelectionFont
+                    RichTextBox1.SelectedText = QuizTextBox.Text.Chars(i)
                 End If
             Next
             If HasForm = False Then
@@ -374,12 +375,9 @@ Public Class ImportWizard2
             For i = 0 To QuizTextBox.Text.Length - 1
                 QuizTextBox.Select(i, 1)
                 Try
-                    QuizTextBox.Select(i, 2)
-                    tobefound = QuizTextBox.SelectedText
-                    QuizTextBox.Select(i + 1, 1)
-                    temp = QuizTextBox.SelectedText
-                    QuizTextBox.Select(i, 1)
-                    charater = QuizTextBox.SelectedText
+                    tobefound = Mid(QuizTextBox.Text, i + 1, 2)
+                    temp = Mid(QuizTextBox.Text, i + 2, 1)
+                    charater = Mid(QuizTextBox.Text, i + 1, 1)
                 Catch
                     GoTo NextChar
                 End Try
@@ -687,7 +685,7 @@ NextChar:
             SaveXMLTempFile(QuizTextBox.Text)
 
             Dim line As String
-            Dim sr As New System.IO.StreamReader("temp.xml")
+            Dim sr As New System.IO.StreamReader(UserProjectsFolder & "\temp.xml")
             Do
                 line = sr.ReadLine()
                 Console.WriteLine(line)
@@ -733,13 +731,11 @@ NextChar:
         outputFileWriter.Close()
         outputFileWriter.Dispose()
 
-        If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\XMLSample.jpg") = True Then
+        If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\XMLsample.jpg") = True Then
             Exit Function
         End If
         Dim myBitmap As Bitmap = My.Resources.XMLSample
-        ' File names on Windows are case-insensitive, so this is the same file that was checked as
-        ' XMLSample.jpg.
-        myBitmap.Save(UserProjectsFolder & "\XMLsample.jpg")
+        myBitmap.Save(UserProjectsFolder & "/XMLsample.jpg")
 
     End Function
 
@@ -755,7 +751,7 @@ NextChar:
             End If
             If My.Computer.FileSystem.FileExists(UserProjectsFolder & "\sample.jpg") = False Then
                 Dim myBitmap As Bitmap = My.Resources.Sample1
-                myBitmap.Save(UserProjectsFolder & "\sample.jpg")
+                myBitmap.Save(UserProjectsFolder & "/sample.jpg")
             End If
 
             Dim xFrmHTMLView As New FrmHTMLView

@@ -105,7 +105,7 @@ Public Class MoveQuestions
             XQuestionExplanation(I) = QuestionExplanation(I)
             XCritical(I) = MCQuizObj.m_Critical(I)
             XMultiAnswers(I) = MultiAnswers(I)
-            For J As Integer = 0 To 6
+            For J As Integer = 0 To 7
                 XAnsTips(J, I) = AnsTips(J, I)
             Next
         Next
@@ -145,7 +145,7 @@ Public Class MoveQuestions
                     QuestionExplanation(NewCount) = XQuestionExplanation(SelectedIndex)
                     MCQuizObj.m_Critical(NewCount) = XCritical(SelectedIndex)
                     MultiAnswers(NewCount) = XMultiAnswers(SelectedIndex)
-                    For J As Integer = 0 To 6
+                    For J As Integer = 0 To 7
                         AnsTips(J, NewCount) = XAnsTips(J, SelectedIndex)
                     Next
                 End If

@@ -336,9 +336,7 @@ Partial Public Class MultipleChoiceQuizMaker
             message3 = "Confirmation"
         End If
 
-        ' The "&" joins 32 and 4 as text, giving "324", which Option Strict Off turns into style
-        ' 324 = 256 + 64 + 4: Yes/No buttons, the information icon, and No as the default button.
-        userAnswer = MsgBox(message2, 32 & 4, message3)
+        userAnswer = MsgBox(message2, 32 + 4, message3)
 
         ' Any answer other than Yes leaves every setting and menu item untouched.
         If userAnswer = MsgBoxResult.Yes Then

@@ -422,6 +422,9 @@ suite:  If MEDIncluded = False Then MEDFileName = ""
             CurrentPicture = MEDFileName
             If CurrentPicture = Nothing Then Exit Sub
             dividby = 1
+            ' The still is a new picture: the previous picture's retain-size choice does not apply.
+            OriginalImageSize.Checked = False
+            OriginalImageSize.Visible = False
             Dim v_screen As New Rectangle
             v_screen = System.Windows.Forms.Screen.PrimaryScreen.Bounds
             Dim ImageCalibre As Integer = v_screen.Height

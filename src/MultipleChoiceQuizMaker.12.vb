@@ -140,8 +140,26 @@ Partial Public Class MultipleChoiceQuizMaker
         End If
     End Function
 
-    Private Sub MakeQuizWithSelectedQuestions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MakeQuizWithSelectedQuestions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSelectedQuestions.Click
+        ' Dbase lists tempques.txt (" n|;question*|*", as for the other question lists) and sets
+        ' ItemSelected(n - 1) for each checked question; the others are removed from the quiz.
+        Dim MyQuestStr As String = ""
+        GetQuizStatus()
+        For CounterTwo As Integer = 0 To MCQuizObj.Count - 1
+            MyQuestStr = MyQuestStr & Str(CounterTwo + 1) & "|;" & Trim(Replace(MCQuizObj.Question(CounterTwo), vbLf, " ")) & "*|*"
+        Next CounterTwo
+        My.Computer.FileSystem.WriteAllText(UserProjectsFolder & "\tempques.txt", MyQuestStr, False)
 
+        FeedBack = False
+        Dim SelectForm As New Dbase
+        SelectForm.ShowDialog()
+        If FeedBack = False Then Exit Sub
+        FeedBack = False
+
+        For Question As Integer = MCQuizObj.Count - 1 To 0 Step -1
+            If ItemSelected(Question) = False Then MCQuizObj.DeleteQuestion(Question + 1)
+        Next
+        GoToSelectedQuestion(1)
     End Sub
 
     ''' <summary>

@@ -200,8 +200,6 @@ Partial Public Class MultipleChoiceQuizMaker
         GetQuizStatus()
         m_ProgramType = ProgramType.Classic
         SQClassic = True
-        mnuISinglePage.Checked = False
-        mnuISingleQuestion.Checked = True
 
         ' An exception from the dialog or the save is swallowed and falls through to
         ' RestoreSettings, so the author's settings are restored on success, cancel or error

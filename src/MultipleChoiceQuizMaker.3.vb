@@ -71,7 +71,8 @@ Partial Public Class MultipleChoiceQuizMaker
         'tlbBAddAnswer
         '
         Me.tlbBAddAnswer.Text = "Answer"
-        Me.tlbBAddAnswer.ToolTipText = "Add a new question."
+        Me.tlbBAddAnswer.ToolTipText = "Add another answer to the current question."
+        Me.tlbBAddAnswer.Visible = True
         '
         'tlbBInsertImage
         '

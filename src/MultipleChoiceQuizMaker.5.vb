@@ -82,9 +82,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 rbNo.Checked = True
             End If
             LblQuestionNumber.Text = m_CurrentQuestion
-        End If
-        ' This block runs after the Open check, whether or not Open returned True. Question
-        ' numbers are 1-based and the quiz arrays are 0-based, hence the "- 1".
+        ' Question numbers are 1-based and the quiz arrays are 0-based, hence the "- 1".
         CurrentPicture = MCQuizObj.Image(m_CurrentQuestion - 1).Path
         ' An empty path and "none" in any letter case both mean the question has no picture.
         If CurrentPicture <> vbNullString And LCase(CurrentPicture) <> "none" Then
@@ -128,6 +126,7 @@ Partial Public Class MultipleChoiceQuizMaker
                     OriginalImageSize.Text = "Originalbildgrösse in dem Quiz ...? (" & Trim(Str(ImageMaxWidth)) & " x" & Trim(Str(ImageMaxHeight)) & ")"
                 End If
             End If
+        End If
         End If
 
         If MCQuizObj.ShowCorrectAnswer Then

@@ -50,32 +50,12 @@ Partial Public Class MultipleChoiceQuizMaker
                 QuestionExplanation(0) = ""
                 Starter2()
                 Me.Close()
-
+                Exit Sub
             End If
             ' Once the fields are cleared, the view moves back to the question before the deleted
             ' one.
             GoToSelectedQuestion(m_CurrentQuestion - 1)
             Exit Sub
-        Else
-            Dim intLoop As Integer
-
-            intLoop = MCQuizObj.Count
-            ' Each parallel array loses its last slot while keeping the leading entries. They must
-            ' all end up the same length, or later lookups by question index go out of step.
-            ReDim Preserve MCQuizObj.m_Question(UBound(MCQuizObj.m_Question) - 1)
-            ReDim Preserve MCQuizObj.m_WrittenAnswer(UBound(MCQuizObj.m_WrittenAnswer) - 1)
-            ReDim Preserve MCQuizObj.m_Answers(UBound(MCQuizObj.m_Answers) - 1)
-            ReDim Preserve MCQuizObj.m_CorrectAnswer(UBound(MCQuizObj.m_CorrectAnswer) - 1)
-            ReDim Preserve MCQuizObj.m_Images(UBound(MCQuizObj.m_Images) - 1)
-            ReDim Preserve MCQuizObj.m_Hints(UBound(MCQuizObj.m_Hints) - 1)
-            ReDim Preserve MCQuizObj.m_Critical(UBound(MCQuizObj.m_Critical) - 1)
-            ReDim Preserve QuestionExplanation(UBound(QuestionExplanation) - 1)
-
-            ' This must come after m_Question has been shrunk, because it takes its size from that
-            ' array. ReDim Preserve can only resize the last dimension, so the eight tip rows stay
-            ' and only the question columns drop.
-            ReDim Preserve AnsTips(7, UBound(MCQuizObj.m_Question))
-            ReDim Preserve MultiAnswers(UBound(MultiAnswers) - 1)
         End If
 
         If MCQuizObj.Count < m_CurrentQuestion Then

@@ -91,7 +91,7 @@ Partial Public Class MultipleChoiceQuizMaker
             txtQuestion.Text = MCQuizObj.Question(m_CurrentQuestion - 1).Trim()
 
 
-            LblQuestionNumber.Text = m_CurrentQuestion - 1
+            LblQuestionNumber.Text = m_CurrentQuestion
 
 
             Dim CheckBoxCount As Integer
@@ -567,7 +567,7 @@ Partial Public Class MultipleChoiceQuizMaker
         QuizStatus = 0
         QuizStatus = CInt(CatchAll())
 
-        If QuizStatus = 55 Then
+        If QuizStatus = 0 Then
             Exit Sub
         End If
         GetQuizStatus()

@@ -274,6 +274,8 @@ NoWayOutHere:
                     If OriginalImageSize.Checked Then
                         ImageHeight = ImageMaxHeight
                     End If
+                    ' The picture's Border as the rest of the code reads it: 1 border, 10 original size, 11 both.
+                    qstring = IIf(MCQuizObj.ImageBorder, 1, 0) + IIf(OriginalImageSize.Checked, 10, 0)
 
                 Catch
                     ' These fixed height and alignment values are used when the preview size or
@@ -546,7 +548,8 @@ NoSaveNecessary:
         Dim i As Integer
         i = 0
         i = CInt(CatchAll())
-        If i = 55 Then Exit Sub
+        ' The click has already checked rbYes, so a refusal puts the choice back to No.
+        If i = 0 Then rbNo.Checked = True : Exit Sub
 
         rbYes.Checked = True
         rbNo.Checked = False
@@ -624,7 +627,7 @@ NoSaveNecessary:
 
         GetQuizStatus()
         'Check properties...
-        If MCQuizObj.CorrectAnswer(m_CurrentQuestion - 1) = m_ControlCount - 1 Then
+        If m_CheckBoxes(m_ControlCount - 1).Checked Then
             MCQuizObj.CorrectAnswer(m_CurrentQuestion - 1) = 1
             m_CheckBoxes(MCQuizObj.CorrectAnswer(m_CurrentQuestion - 1) - 1).Checked = True
 

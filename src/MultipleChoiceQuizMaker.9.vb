@@ -73,7 +73,7 @@ Partial Public Class MultipleChoiceQuizMaker
             GetQuizStatus()
             My.Settings.QuizTitle = "Unknown"
 
-            mdlFileAccess.MySoundFiles.settings.save()
+            My.Settings.Save()
 
             GoToQuestionButton.Visible = False
         Catch
@@ -133,10 +133,10 @@ NewQuiz1:
         ElseIf m_Textfields(1).Text = "" And rbNo.Checked = True And m_CurrentQuestion > MCQuizObj.Count Then
             errValue = 1
         Else
-            ' In every other case CatchAll runs, and a return of 55 stops the handler before any
-            ' save or shuffle.
+            ' In every other case CatchAll runs, and a return of False (0) stops the handler
+            ' before any save or shuffle.
             errValue2 = CatchAll()
-            If errValue2 = 55 Then
+            If errValue2 = 0 Then
                 Exit Sub
             End If
         End If
@@ -327,7 +327,7 @@ NextLable:
             errValue = 1
         Else
             errValue2 = CatchAll()
-            If errValue2 = 55 Then
+            If errValue2 = 0 Then
                 Exit Sub
             End If
         End If

@@ -131,15 +131,13 @@ Friend Class SubmitCGI
         CGIMailerSet = True
 
         My.Settings.CGILocationAddress = MCQuizObj.CGILocation
-        ' Option 2 marks CGI mode and Command3 writes 0. The cleaned address goes to
-        ' SubmitResultsCGI, not SubmitResultsEMailAddress.
+        ' Option 2 marks CGI mode and Command3 writes 0.
         My.Settings.SubmitResultsOptions = 2
-        My.Settings.SubmitResultsCGI = mailaddress
+        My.Settings.SubmitResultsEMailAddress = mailaddress
         My.Settings.Save()
 
-        ' The form is hidden rather than closed, and Text1 then shows the address without its
-        ' quotes.
-        Me.Hide()
+        ' Under Mono, hiding the dialog would leave the main window disabled.
+        Me.Close()
         Text1.Text = mailaddress
         Dim SaveOK2, LoadOK2 As Integer
         SaveOK2 = 0 : LoadOK2 = 0
@@ -208,7 +206,7 @@ Friend Class SubmitCGI
             My.Settings.SubmitResultsCGI = "support@softwarevendor.example"
             My.Settings.Save()
         End If
-        Text1.Text = My.Settings.SubmitResultsCGI
+        Text1.Text = My.Settings.SubmitResultsEMailAddress
 
         ' An empty saved location falls back to the default on MCQuizObj only. It is not saved
         ' here.

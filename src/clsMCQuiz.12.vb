@@ -67,12 +67,12 @@ Partial Public Class clsMCQuiz
                     ReDim Preserve m_CorrectAnswer(UBound(m_CorrectAnswer) - 1)
                     ReDim Preserve m_Images(UBound(m_Images) - 1)
                     ReDim Preserve m_Hints(UBound(m_Hints) - 1)
-                    ReDim Preserve m_Critical(UBound(m_Question) - 1)
+                    ReDim Preserve m_Critical(UBound(m_Question))
                     ' Only the last dimension of an array can change under ReDim Preserve, so
                     ' AnsTips keeps the answer slot (0 to 7) first and the question index second.
-                    ReDim Preserve AnsTips(7, UBound(m_Question) - 1)
-                    ReDim Preserve QuestionExplanation(UBound(m_Question) - 1)
-                    ReDim Preserve MultiAnswers(UBound(m_Question) - 1)
+                    ReDim Preserve AnsTips(7, UBound(m_Question))
+                    ReDim Preserve QuestionExplanation(UBound(m_Question))
+                    ReDim Preserve MultiAnswers(UBound(m_Question))
                 End If
             Next i
             ErrorWhere = 1
@@ -140,6 +140,7 @@ Partial Public Class clsMCQuiz
             Writer.WriteElementString(m_XMLTaskManager, CStr(m_TaskManager))
             Writer.WriteElementString(m_XMLRelocate, CStr(m_Relocate))
             Writer.WriteElementString(m_XMLRelocateLocation, m_RelocateLocation)
+            Writer.WriteElementString(m_XMLCGILocationAddress, m_CGILocation)
             Writer.WriteEndElement()
 
             ' The readers pair values by position. The section holds all questions, then all

@@ -105,7 +105,7 @@ Partial Public Class clsMCQuiz
         Dim TempPicture As New structPicture
         Dim AnsCycle As Integer
         Dim HighQuestionConst As Integer
-        HighQuestionConst = 6
+        HighQuestionConst = 7
         'Set the Lower and Upper bounds
         LBound = m_Question.GetLowerBound(0)
         UBound = m_Question.GetUpperBound(0)

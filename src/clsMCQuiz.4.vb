@@ -299,10 +299,10 @@ NewDoc:
                         ReDim Preserve m_CorrectAnswer(UBound(m_CorrectAnswer) - 1)
                         ReDim Preserve m_Images(UBound(m_Images) - 1)
                         ReDim Preserve m_Hints(UBound(m_Hints) - 1)
-                        ReDim Preserve m_Critical(UBound(m_Question) - 1)
-                        ReDim Preserve AnsTips(7, UBound(m_Question) - 1)
-                        ReDim Preserve QuestionExplanation(UBound(m_Question) - 1)
-                        ReDim Preserve MultiAnswers(UBound(m_Question) - 1)
+                        ReDim Preserve m_Critical(UBound(m_Question))
+                        ReDim Preserve AnsTips(7, UBound(m_Question))
+                        ReDim Preserve QuestionExplanation(UBound(m_Question))
+                        ReDim Preserve MultiAnswers(UBound(m_Question))
 
                     End If
 
@@ -424,6 +424,7 @@ NewDoc:
                 writer.WriteElementString(m_XMLTaskManager, m_TaskManager)
                 writer.WriteElementString(m_XMLRelocate, m_Relocate)
                 writer.WriteElementString(m_XMLRelocateLocation, m_RelocateLocation)
+                writer.WriteElementString(m_XMLCGILocationAddress, m_CGILocation)
 
                 ' close this item's root element
                 writer.WriteEndElement()

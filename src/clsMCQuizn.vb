@@ -39,6 +39,7 @@ Partial Public Class clsMCQuiz
                 m_Images(i).Alignment = m_Images(i + 1).Alignment
                 m_Images(i).Height = m_Images(i + 1).Height
                 m_Images(i).Width = m_Images(i + 1).Width
+                m_Images(i).Border = m_Images(i + 1).Border
                 m_CorrectAnswer(i) = m_CorrectAnswer(i + 1)
                 m_WrittenAnswer(i) = m_WrittenAnswer(i + 1)
                 m_Critical(i) = m_Critical(i + 1)

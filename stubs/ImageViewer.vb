@@ -497,7 +497,14 @@ Namespace ImageViewer
             thumbnails.Images.Clear()
             thumbnailsLoaded = False
             For Each entry As String In entries
-                If (System.IO.File.GetAttributes(entry) And FileAttributes.Hidden) = 0 Then list.Items.Add(MakeItem(New CShItem(entry)))
+                ' An entry that can't be read back by its name (under MONO_IOMAP, a name with "\")
+                ' is left out like a hidden one.
+                Dim attributes As FileAttributes = FileAttributes.Hidden
+                Try
+                    attributes = System.IO.File.GetAttributes(entry)
+                Catch ex As IOException
+                End Try
+                If (attributes And FileAttributes.Hidden) = 0 Then list.Items.Add(MakeItem(New CShItem(entry)))
             Next
             list.EndUpdate()
             If viewStyle = ExpListView.Tile Then LoadThumbnails()
