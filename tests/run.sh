@@ -6,4 +6,4 @@ cd "$(dirname "$0")"
 dotnet build -nologo -v q MCExamMakerSuite.Tests.vbproj -o bin/out
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* bin/out/
 export MONO_IOMAP=all HOME="$(mktemp -d)"
-xvfb-run -a mono bin/out/xunit.console.exe bin/out/MCExamMakerSuite.Tests.dll -noshadow -parallel none
+timeout 1500 xvfb-run -a mono bin/out/xunit.console.exe bin/out/MCExamMakerSuite.Tests.dll -noshadow -parallel none
