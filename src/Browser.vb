@@ -19,6 +19,8 @@ Public Class Browser
         ' as one, so exe ""location"" passes the page quoted once, like exe "location".
         arguments = Trim(Mid(LaunchPattern, 4))
         arguments = Replace(arguments, """""", """")
+        ' Paths are built with "\"; a browser on a system whose separator is "/" takes them so.
+        If IO.Path.DirectorySeparatorChar = "/"c Then location = Replace(location, "\", "/")
         arguments = Replace(arguments, "location", location)
         Process.Start(m_ExePath, arguments)
     End Sub

@@ -293,7 +293,7 @@ Public Class ImportWizard2
         ' Taken before the first pass rewrites QuizTextBox, so the error paths below can put back
         ' the formatted text as it was.
         Dim rtfbuffer As String = QuizTextBox.Rtf  'Buffers the formatted text so it can be restored after an error.
-        Dim italiccount As Integer = 0
+        Dim italiccount As Integer = 1
         Dim QuestionStartIndex As Integer = 0
         Dim AnswerOpen As Integer = 0
         Dim questioncount As Integer = -1
@@ -330,7 +330,6 @@ Public Class ImportWizard2
                 ' distinct bits, so Bold + Italic equals Bold Or Italic. A bold-italic space is
                 ' tolerated.
                 If currentStyle = FontStyle.Bold + Italic And QuizTextBox.SelectedText <> " " Then
-                    MsgBox(QuizTextBox.SelectedText)
                     MsgBox("Some of the text in your file is marked as both Bold AND Italics." & vbCrLf & "Please correct the entries and make sure that" & vbCrLf & "only your questions are in bold text and only your answers in italics!")
                     Cursor.Current = Cursors.Default
                     Return "Cancel"

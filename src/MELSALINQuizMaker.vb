@@ -50,7 +50,7 @@ Partial Public Class MELSALINQuizMaker
         If First < 0 Then First = 0
         AddQuizFile(openFileDlg.FileName)
         For Question As Integer = First To MCQuizObj.Count - 1
-            AddRow(New String() {Str(Question + 1), Replace(MCQuizObj.m_Question(Question), vbLf, " ")})
+            AddRow(New String() {Trim(Str(Question + 1)), Replace(MCQuizObj.m_Question(Question), vbLf, " ")})
         Next
     End Sub
 
@@ -60,7 +60,7 @@ Partial Public Class MELSALINQuizMaker
     ''' trailing "+" marks the correct answer, "*x*" in an answer separates its tip, and an image
     ''' is kept only if it is in UserProjectsFolder\Resources\Images.
     ''' </summary>
-    Private Sub AddQuizFile(ByVal QuizFile As String)
+    Friend Sub AddQuizFile(ByVal QuizFile As String)
         Const Elements As String = "/Quiz/QuizElements/"
         Dim xmlQuiz As New XmlDocument
         xmlQuiz.XmlResolver = Nothing

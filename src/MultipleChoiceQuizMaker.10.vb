@@ -581,7 +581,7 @@ Partial Public Class MultipleChoiceQuizMaker
             Me.MenuISubmitCGI.Checked = True
             Me.mnuISetEMailAddress.Checked = False
             My.Settings.QRMSet = False
-            My.Settings.CGIMailerSet = False
+            My.Settings.CGIMailerSet = True
             My.Settings.LocalHostSet = False
             My.Settings.Save()
         End If

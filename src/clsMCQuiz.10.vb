@@ -464,6 +464,17 @@ Partial Public Class clsMCQuiz
 
     End Sub
 
+    ''' <summary>
+    ''' Runs on the worker thread for SaveAsEBookCollection: packs the e-book collection, the files
+    ''' in UserProjectsFolder\Resources\MyEBook, into the e-book bingo names.
+    ''' </summary>
+    Private Sub EBookCollectionWorker_DoWork(ByVal sender As Object, ByVal e As ComponentModel.DoWorkEventArgs) Handles EBookCollectionWorker.DoWork
+        Dim fs As New Scripting.FileSystemObject
+        Dim Ebook As New TACEBook
+        Ebook.Create(UserProjectsFolder & "\Resources\MyEBook", fs.GetParentFolderName(bingo), fs.GetFileName(bingo), Application.StartupPath, Path.GetTempPath, True)
+        If Ebook.EBookError.CreationStatus = False Then BackGroundWorkerSuccess = False
+    End Sub
+
 
 #End Region
 

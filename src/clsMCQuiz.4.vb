@@ -701,6 +701,15 @@ NewDoc:
 
                 End Try
             End If
+            ' The SCORM package goes to the .zip the save dialog took (SCORMPath).
+            If SCORM Then
+                Try
+                    If SaveAsSCORM(SCORMPath) = False Then Return False
+                Catch ex As Exception
+                    CatchIt(ex)
+                    Return False
+                End Try
+            End If
         End If
         Return True
     End Function

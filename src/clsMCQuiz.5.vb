@@ -99,7 +99,8 @@ Partial Public Class clsMCQuiz
             Application.DoEvents()
         Loop
         WhichBackgroundWorker = 0
-        If EBookReturnValue = 1 Then
+        ' The worker leaves 0 on success and 2 to 14 for a failed build.
+        If EBookReturnValue <> 0 Then
             splash.Close()
             EBookWorker.CancelAsync()
             EBookWorker.Dispose()
@@ -166,11 +167,27 @@ Partial Public Class clsMCQuiz
                 Shell(FilePath, AppWinStyle.MinimizedFocus)
             End If
         End If
-        Me.Feedback = False
+        ' Clears the answer the prompt left in the global FeedBack, which the caller reads as a
+        ' failed save when it is True.
+        mdlGlobals.FeedBack = False
     End Function
 
+    ''' <summary>
+    ''' Packs the e-book collection (Resources\MyEBook, as DisplayEBookCollection lists it) into
+    ''' FilePath on EBookCollectionWorker. True when the e-book was written.
+    ''' </summary>
     Public Function SaveAsEBookCollection(ByVal FilePath As String) As Boolean Implements mdlIQuiz.IQuiz.SaveAsEBookCollection
-
+        bingo = FilePath
+        BackGroundWorkerSuccess = True
+        EBookCollectionWorker = New ComponentModel.BackgroundWorker()
+        WhichBackgroundWorker = 2
+        EBookCollectionWorker.RunWorkerAsync(FilePath)
+        Do While EBookCollectionWorker.IsBusy = True
+            Application.DoEvents()
+        Loop
+        WhichBackgroundWorker = 0
+        EBookCollectionWorker.Dispose()
+        Return BackGroundWorkerSuccess
     End Function
 
     Public Function SaveAsEncryptedHTML(ByVal FilePath As String) As Boolean Implements mdlIQuiz.IQuiz.SaveAsEncryptedHTML
@@ -224,12 +241,11 @@ Partial Public Class clsMCQuiz
             Exit Function
         End If
         If SaveOption = 70 Then
-            ' The FTP path deletes and recreates the whole UserTempFolder, so everything
-            ' previously staged there, including any earlier FTPUpload contents, is lost.
-            If oFSO.FolderExists(UserTempFolder) = True Then
-                oFSO.DeleteFolder(UserTempFolder, True)
+            ' The FTP path empties UserTempFolder\FTPUpload, so no earlier upload is staged
+            ' again. UserTempFolder itself holds the coded page copied below.
+            If oFSO.FolderExists(UserTempFolder & "\FTPUpload") = True Then
+                oFSO.DeleteFolder(UserTempFolder & "\FTPUpload", True)
             End If
-            oFSO.CreateFolder(UserTempFolder)
             FilePathDest = UserTempFolder & "\FTPUpload\"
             FTPQuizFilePath = FilePathDest
             If oFSO.FolderExists(FilePathDest) = False Then

@@ -122,6 +122,7 @@ lblSkipDefault:
         Script = Mid(NewScript, d + 23, Length)
         If MCQuizObj.AllowedTries = -1 Then MCQuizObj.AllowedTries = 0
         Add = start + "var Amber=" & Str(MCQuizObj.AllowedTries) & Script
+        If SaveOption = 3 Then MCQuizObj.AllowedTries = CacheAllowed
         Text = Replace(Text, "<!--ANCHOR#100-->", Add)
         Return Nothing
 

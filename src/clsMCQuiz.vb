@@ -406,6 +406,11 @@ Err_Handler:
     ''' <param name="ListviewControl">Required currentlly.  When more than one quiz type is introduced this variable is to be removed</param>
     ''' <remarks></remarks>
     Public Sub DisplayEBookCollection(ByVal ListviewControl As ListView) Implements IMCQuiz.DisplayEBookCollection
+        ' The collection is the files in Resources\MyEBook, which SaveAsEBookCollection packs.
+        ListviewControl.Items.Clear()
+        For Each FileName As String In System.IO.Directory.GetFiles(UserProjectsFolder & "\Resources\MyEBook")
+            ListviewControl.Items.Add(System.IO.Path.GetFileName(FileName))
+        Next
     End Sub
     ''' <summary>
     ''' Displays the question bank

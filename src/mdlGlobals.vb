@@ -6,9 +6,10 @@ Imports System.IO
 ''' </summary>
 Public Module mdlGlobals
 
-    ' Page generator of the quiz: the codes m_ProgramType holds.
+    ' Page generator of the quiz: the codes m_ProgramType holds. Classic is the one-question page
+    ' (makeSinglePageHTML): SQClassic, the classic captions and the template editor all serve it.
     Public Enum ProgramType
-        Classic = 1
+        Classic = 2
     End Enum
 
     ' The quiz being edited; CurrentQuizObject is the same quiz when it is saved or viewed.

@@ -1,0 +1,63 @@
+Imports System.IO
+Imports <xmlns="http://www.imsproject.org/xsd/imscp_rootv1p1p2">
+Imports <xmlns:adlcp="http://www.adlnet.org/xsd/adlcp_rootv1p2">
+
+Partial Public Class clsMCQuiz
+
+    ''' <summary>
+    ''' The SCORM package (SCORM = True): the web page staged as UserTempFolder\FTPUpload\index.html
+    ''' with the files it uses and a SCORM 1.2 imsmanifest.xml, zipped into FilePath, the .zip the
+    ''' save dialog took. The page is built as for SaveOption 1 whatever the chosen format.
+    ''' </summary>
+    Private Function SaveAsSCORM(ByVal FilePath As String) As Boolean
+        Dim Folder As String = UserTempFolder & "/FTPUpload"
+        Dim MS As Integer = SaveOption
+        SaveOption = 1
+        MakePage()
+        SaveOption = MS
+        If ReleaseMe = False Then Return False
+
+        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        Directory.CreateDirectory(Folder)
+        CopyPage(UserProjectsFolder & "/temp.html", Folder, "index.html")
+        ScormManifest(Folder).Save(Folder & "/imsmanifest.xml")
+
+        If File.Exists(FilePath) Then File.Delete(FilePath)
+        Using Zip As New Ionic.Zip.ZipFile
+            Zip.AddDirectory(Folder)
+            Zip.Save(FilePath)
+        End Using
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' One organisation with one item, launching the single SCO index.html, which lists every
+    ''' staged file.
+    ''' </summary>
+    Private Function ScormManifest(ByVal Folder As String) As XDocument
+        Dim Title As String = StripHTML(m_QuizTitle)
+        Dim Files = From FileName In Directory.GetFiles(Folder, "*", SearchOption.AllDirectories)
+                    Select Replace(Mid(FileName, Len(Folder) + 2), "\", "/")
+        Return <?xml version="1.0" encoding="UTF-8"?>
+               <manifest identifier="MCQuizManifest" version="1.0">
+                   <metadata>
+                       <schema>ADL SCORM</schema>
+                       <schemaversion>1.2</schemaversion>
+                   </metadata>
+                   <organizations default="ORG1">
+                       <organization identifier="ORG1">
+                           <title><%= Title %></title>
+                           <item identifier="ITEM1" identifierref="RES1">
+                               <title><%= Title %></title>
+                           </item>
+                       </organization>
+                   </organizations>
+                   <resources>
+                       <resource identifier="RES1" type="webcontent" adlcp:scormtype="sco" href="index.html">
+                           <%= From Name In Files Select <file href=<%= Name %>/> %>
+                       </resource>
+                   </resources>
+               </manifest>
+    End Function
+
+End Class
