@@ -405,7 +405,8 @@ Module MHTMLSupport
         Dim varFilePathArray
         Dim varStrippedPathArray
         strFileToWorkWith = FSO.GetFileName(strInputPathandFilename)
-        varBasePath = Split(strInputPathandFilename, "\")
+        ' The folder part may be written with "/" as well as "\".
+        varBasePath = Split(Replace(strInputPathandFilename, "/", "\"), "\")
         strTempFolder = "C:\html\Resources\"
         strTempFolder = strTempFolder & varBasePath(UBound(varBasePath) - 1) & "\" & strFileToWorkWith
         varFilePathArray = Split(strInputPathandFilename, "\")

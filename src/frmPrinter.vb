@@ -30,6 +30,10 @@ Partial Public Class frmPrinter
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         ' Without an installed printer both print paths throw; the reason is shown instead.
+        ' Mono's print dialog and preview keep their controller in the shared document, so a print
+        ' after a preview went to the preview and a preview after a print went to the printer:
+        ' each starts from a plain controller.
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         Try
             If PrintDialog1.ShowDialog() = DialogResult.OK Then
                 PrintDocument1.Print()
@@ -45,6 +49,7 @@ Partial Public Class frmPrinter
             MsgBox("No printers are installed.", MsgBoxStyle.Exclamation, "Print Preview")
             Exit Sub
         End If
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         Try
             PrintPreviewDialog1.ShowDialog()
         Catch ex As Exception
