@@ -69,13 +69,13 @@ Public Class UpdateCheckTests
 
     <Fact>
     Public Sub NewerVersionOnTheUpdateHostLeadsToTheMessage()
-        ' Two digits against one: compared as text, "12.0" would sort below "2.9".
-        Assert.True(UpdateOffered("MC Exam Maker|update|" & New Version(Running.Major + 10, 0).ToString))
+        Assert.True(UpdateOffered("MC Exam Maker|update|" & New Version(Running.Major + 1, 0).ToString))
         Assert.Equal("GET http://www.quizvendor.example/update/mcexamupdate.dat HTTP/1.1", RequestLine)
     End Sub
 
     <Fact>
     Public Sub SameVersionOrNoAnswerFromTheUpdateHostStaysSilent()
+        ' Written with four parts ("2.0.0.0"): compared as text, it would sort above "2.0.0".
         Assert.False(UpdateOffered("MC Exam Maker|update|" & Running.ToString))
         Assert.False(UpdateOffered(Nothing))
     End Sub
