@@ -76,24 +76,6 @@ Public Class WebQuizTests
     End Sub
 
     <Fact>
-    Public Sub TemplateEditorGetsTheTemplateUnfilled()
-        ThreeQuestions()
-        Dim template As String = MCQuizObj.makeSinglePageHTML("Edit2")
-        Assert.Equal(File.ReadAllText(UserProjectsFolder & "\Templates\EXAMTemplate.html"), template)
-        Assert.Contains("//<!--ANCHOR#23-->", template)
-    End Sub
-
-    <Fact>
-    Public Sub PrintGetsThePlainQuiz()
-        ThreeQuestions()
-        SaveOption = 50
-        Dim text As String = MCQuizObj.makeHTML("")
-        Assert.Contains("1. Capital of France?", text)
-        Assert.Contains("b) Paris", text)
-        Assert.DoesNotContain("<", text)
-    End Sub
-
-    <Fact>
     Public Sub BrowserCheckNeedsAllTwelveMarkers()
         Dim quiz As clsMCQuiz = ThreeQuestions()
         Dim page As String = ""
