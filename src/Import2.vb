@@ -345,6 +345,8 @@ add:        DataGridView1.Rows(m_SelectedRow).Cells(column).Value = ImportText
                     DataGridView1.Rows.Add(row)
                     DataGridView1.CurrentCell = DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(0)
                 End If
+                ' SelectionChanged ran during RemoveAt, when the row indexes were not yet moved up.
+                m_SelectedRow = DataGridView1.CurrentRow.Index
             End If
             myForm = Nothing
             ' ReDim without Preserve resets all eleven elements to Nothing, so the next edit does

@@ -27,17 +27,17 @@ Partial Public Class ImportEdit
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         StoreTexts()
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Close()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         If MsgBox("Remove this question from the import?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ImporterText(10) = "Yes"
-            Me.Close()
+            Me.DialogResult = DialogResult.OK
         End If
     End Sub
 End Class

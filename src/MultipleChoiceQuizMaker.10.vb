@@ -258,6 +258,7 @@ Partial Public Class MultipleChoiceQuizMaker
         '***************************************************************************
         Me.mnuISaveToFileYes.Checked = True
         Me.mnuISaveToFileNo.Checked = False
+        SaveToFileOption = My.Settings.SaveToFileOption
         'UPGRADE_WARNING: Impossible de convertir l'attribut par défaut de Settings en un attribut par défaut de Boolean.. Cliquez ici pour plus d'informations. 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="S703c1cdec094e78d94028702e0fd102cce1909b44f07589bca45a6a788e3393"'
         If My.Settings.SaveToFileOption = True Then
             Me.mnuISaveToFileYes.Checked = True

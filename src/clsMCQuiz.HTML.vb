@@ -48,6 +48,7 @@ Partial Public Class clsMCQuiz
             For i = 0 To UBound(m_Question)
                 Questions &= QuestionBlock(i)
             Next
+            If SaveOption = 2 Then Questions = "<script type='text/javascript'>document.write(" & Literal(Questions) & ");</script>"
             text = Replace(text, "<!--***QUESTIONS***-->", Questions)
             text = Replace(text, "//<!--***ANSWERS***-->", PageData(1))
             text = Replace(text, "var PMatching=1;", "var PMatching=" & IIf(m_PartialMatching, 1, 0) & ";")
@@ -176,7 +177,8 @@ NoPage:
 
     ''' <summary>
     ''' Fills the markers both layouts share: title, colours and background, sounds, options,
-    ''' submit address, timer, question count, hints, buttons and the PHP form.
+    ''' submit address, timer, question count, hints, buttons, the PHP form, the save-to-file
+    ''' button, the decoder of the encrypted page and the SCORM calls.
     ''' </summary>
     Private Function FillPage(ByVal text As String) As String
         Dim i As Integer
@@ -225,7 +227,7 @@ NoPage:
         For i = 0 To UBound(m_Question)
             Hint = ""
             If m_Hints IsNot Nothing AndAlso i <= UBound(m_Hints) Then Hint = m_Hints(i)
-            s &= "hints[" & i & "]=""" & JS(StripHTML(Hint)) & """;" & vbCrLf
+            s &= "hints[" & i & "]=" & Literal(StripHTML(Hint)) & ";" & vbCrLf
         Next
         text = Replace(text, "//<!--***QUIZTIP***-->", s)
 
@@ -236,6 +238,9 @@ NoPage:
         If SaveOption = 4 Or SaveOption = 5 Then
             text = Replace(text, "<!--HERE COMES THE PHP SECTION-->", "<!--HERE COMES THE PHP SECTION-->" & PHPForm())
         End If
+        If SaveOption = 2 Then text = Replace(text, "function decodeIT(s){return s;}", "function decodeIT(s){return decodeURIComponent(s);}")
+        text = Replace(text, "//<!--SAVETOFILE-->", IIf(SaveToFileOption, "r+="" <input type='button' value='Save Results' onClick='saveResults();'>"";", ""))
+        If SCORM Then text = Replace(text, "<!--ANCHOR-SCORM-->", ScormScript())
         Return text
     End Function
 
@@ -294,21 +299,21 @@ NoPage:
             Texts = ""
             Markup = ""
             For j = 0 To UBound(Answers)
-                Texts &= IIf(j = 0, "", ",") & """" & JS(StripHTML(Answers(j).Answer)) & """"
-                If Layout = 2 Then Markup &= IIf(j = 0, "", ",") & """" & JS(AnswerMarkup(i, j, Answers(j).Answer, 2)) & """"
+                Texts &= IIf(j = 0, "", ",") & Literal(StripHTML(Answers(j).Answer))
+                If Layout = 2 Then Markup &= IIf(j = 0, "", ",") & Literal(AnswerMarkup(i, j, Answers(j).Answer, 2))
             Next
-            s.Append("right[" & i & "]=""" & RightLetters(i, UBound(Answers)) & """;")
+            s.Append("right[" & i & "]=" & Literal(RightLetters(i, UBound(Answers))) & ";")
             If IsWritten(i) And UBound(Answers) >= 0 Then
-                s.Append("written[" & i & "]=""" & JS(StripHTML(Answers(CorrectIndex(i, UBound(Answers))).Answer)) & """;")
+                s.Append("written[" & i & "]=" & Literal(StripHTML(Answers(CorrectIndex(i, UBound(Answers))).Answer)) & ";")
             End If
-            s.Append("qtext[" & i & "]=""" & JS(StripHTML(m_Question(i))) & """;")
+            s.Append("qtext[" & i & "]=" & Literal(StripHTML(m_Question(i))) & ";")
             s.Append("atext[" & i & "]=new Array(" & Texts & ");" & vbCrLf)
             Expl = ExplanationOf(i)
-            s.Append("expl[" & i & "]=""" & JS(Lines(ExplanationText(Expl)) & DealWithQuestionExplanation(Expl, 1, i, Layout)) & """;" & vbCrLf)
+            s.Append("expl[" & i & "]=" & Literal(Lines(ExplanationText(Expl)) & DealWithQuestionExplanation(Expl, 1, i, Layout)) & ";" & vbCrLf)
             If Layout = 2 Then
-                s.Append("Q[" & i & "]=""" & JS(Lines(m_Question(i)) & " " & DealWithQuestionExplanation(Expl, 2, i, 2)) & """;" & vbCrLf)
+                s.Append("Q[" & i & "]=" & Literal(Lines(m_Question(i)) & " " & DealWithQuestionExplanation(Expl, 2, i, 2)) & ";" & vbCrLf)
                 s.Append("A[" & i & "]=new Array(" & Markup & ");" & vbCrLf)
-                s.Append("pics[" & i & "]=""" & JS(QuestionPicture(i)) & """;" & vbCrLf)
+                s.Append("pics[" & i & "]=" & Literal(QuestionPicture(i)) & ";" & vbCrLf)
             End If
         Next
         Return s.ToString
@@ -463,6 +468,19 @@ NoPage:
 
     Private Function JS(ByVal Text As String) As String
         Return HttpUtility.JavaScriptStringEncode(Text & "")
+    End Function
+
+    ''' <summary>
+    ''' A script string of quiz data. The encrypted page (SaveOption 2) writes each UTF-8 byte as
+    ''' %XX, as URLDecode reads coded text, and its decodeIT undoes the escapes.
+    ''' </summary>
+    Private Function Literal(ByVal Text As String) As String
+        If SaveOption <> 2 Then Return """" & JS(Text) & """"
+        Dim s As New System.Text.StringBuilder("decodeIT(""")
+        For Each b As Byte In System.Text.Encoding.UTF8.GetBytes(Text & "")
+            s.Append("%" & Hex(b).PadLeft(2, "0"c))
+        Next
+        Return s.Append(""")").ToString
     End Function
 
     Private Function Lines(ByVal Text As String) As String

@@ -31,6 +31,20 @@ Partial Public Class clsMCQuiz
     End Function
 
     ''' <summary>
+    ''' The SCORM 1.2 run-time calls of the page, at its SCORM anchor: the API object of a parent or
+    ''' opener window, LMSInitialize at once, the score and status when the page scores (the
+    ''' templates call scormScore), LMSFinish when the page is left. Without an API nothing happens.
+    ''' </summary>
+    Private Function ScormScript() As String
+        Return "<script type='text/javascript'>" & vbCrLf & _
+            "function scormFind(w){for(var n=0;w&&n<10;n++){try{if(w.API){return w.API;}}catch(e){return null;}if(w.parent==w){return null;}w=w.parent;}return null;}" & vbCrLf & _
+            "var scormAPI=scormFind(window)||(window.opener?scormFind(window.opener):null);" & vbCrLf & _
+            "function scormScore(per,status){if(scormAPI){scormAPI.LMSSetValue('cmi.core.score.raw',''+per);scormAPI.LMSSetValue('cmi.core.lesson_status',status);scormAPI.LMSCommit('');}}" & vbCrLf & _
+            "if(scormAPI){scormAPI.LMSInitialize('');window.addEventListener('pagehide',function(){if(scormAPI){scormAPI.LMSFinish('');scormAPI=null;}});}" & vbCrLf & _
+            "</script>" & vbCrLf
+    End Function
+
+    ''' <summary>
     ''' One organisation with one item, launching the single SCO index.html, which lists every
     ''' staged file.
     ''' </summary>

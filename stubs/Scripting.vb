@@ -59,7 +59,11 @@ Namespace Scripting
             System.IO.Directory.Delete(FolderSpec, True)
         End Sub
 
+        ''' <summary>
+        ''' A file copied onto itself is already in place (Mono's File.Copy would empty it).
+        ''' </summary>
         Public Sub CopyFile(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True)
+            If Path.GetFullPath(Source.Replace("\", "/")) = Path.GetFullPath(Destination.Replace("\", "/")) Then Exit Sub
             System.IO.File.Copy(Source, Destination, OverWriteFiles)
         End Sub
 

@@ -62,7 +62,7 @@ Public Class ExportTests
     End Function
 
     <Fact>
-    Public Sub EncryptedPageForUploadIsStagedWithItsPicture()
+    Public Sub EncryptedPageForUploadHidesTheQuizDataAndIsStagedWithItsPicture()
         Dim quiz As clsMCQuiz = ThreeQuestions()
         SaveOption = 70
         ' The upload variants end Save with False once their file is staged.
@@ -71,8 +71,14 @@ Public Class ExportTests
         Dim Staged As String = UserTempFolder & "/FTPUpload/"
         Assert.Equal("Capitals.html", FTPQuizFileName)
         Dim Page As String = File.ReadAllText(Staged & "Capitals.html", Encoding.Unicode)
-        Assert.Contains("Capital of France?", Page)
-        Assert.Contains("Resources/Images/paris.gif", Page)
+        For Each Text As String In {"Capital of France?", "Paris", "Madrid", "paris.gif", "right[0]=""b"""}
+            Assert.DoesNotContain(Text, Page)
+        Next
+        Assert.Contains("function decodeIT(s){return decodeURIComponent(s);}", Page)
+        Dim Coded As Func(Of String, String) = Function(Name) quiz.URLDecode(0, RegularExpressions.Regex.Match(Page, Name & "=decodeIT\(""([^""]*)""\)").Groups(1).Value)
+        Assert.Equal("Capital of France?", Coded("qtext\[0\]"))
+        Assert.Equal("b", Coded("right\[0\]"))
+        Assert.Contains("Resources/Images/paris.gif", Coded("pics\[0\]"))
         Assert.True(File.Exists(Staged & "Resources/Images/paris.gif"))
         Assert.True(File.Exists(Staged & "Resources/Sounds/tt.wav"))
     End Sub

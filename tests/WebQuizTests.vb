@@ -76,6 +76,30 @@ Public Class WebQuizTests
     End Sub
 
     <Fact>
+    Public Sub SaveResultsButtonFollowsTheSaveToFileSwitch()
+        Dim quiz As clsMCQuiz = ThreeQuestions()
+        m_ProgramType = 1
+        SaveToFileOption = True
+        Dim page As String = quiz.makeHTML("hallo")
+        SaveToFileOption = False
+        Assert.Contains("r+="" <input type='button' value='Save Results' onClick='saveResults();'>"";", page)
+        Assert.DoesNotContain("onClick='saveResults();'", quiz.makeHTML("hallo"))
+    End Sub
+
+    <Fact>
+    Public Sub ScormCallsAreInThePageOnlyWithScorm()
+        Dim quiz As clsMCQuiz = ThreeQuestions()
+        m_ProgramType = 2
+        Assert.DoesNotContain("LMSInitialize", quiz.makeSinglePageHTML("hallo"))
+        SCORM = True
+        Dim page As String = quiz.makeSinglePageHTML("hallo")
+        SCORM = False
+        Assert.Contains("scormAPI.LMSInitialize('');", page)
+        Assert.Contains("scormAPI.LMSSetValue('cmi.core.score.raw',''+per);", page)
+        Assert.Contains("scormAPI.LMSFinish('');", page)
+    End Sub
+
+    <Fact>
     Public Sub BrowserCheckNeedsAllTwelveMarkers()
         Dim quiz As clsMCQuiz = ThreeQuestions()
         Dim page As String = ""
