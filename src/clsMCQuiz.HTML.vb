@@ -614,7 +614,7 @@ NoPage:
         Dim Media As String
         Dim i As Integer
 
-        CopyOne(Source, Folder & "\" & PageName)
+        fso.CopyFile(Source, Folder & "\" & PageName)
         If Not fso.FolderExists(Folder & "\Resources") Then fso.CreateFolder(Folder & "\Resources")
         If Not fso.FolderExists(Target) Then fso.CreateFolder(Target)
         If Not fso.FolderExists(Folder & "\Resources\Sounds") Then fso.CreateFolder(Folder & "\Resources\Sounds")
@@ -626,7 +626,7 @@ NoPage:
                     Media = GetMediaType(Temp)
                     If Media <> "ok" Then Temp = Mid(Temp, 1, Len(Temp) - 8) & Media
                     If Not fso.FileExists(Temp) Then Temp = Images & "f.gif"
-                    CopyOne(Temp, Target & fso.GetFileName(Temp))
+                    fso.CopyFile(Temp, Target & fso.GetFileName(Temp))
                 End If
             Next
         End If
@@ -635,41 +635,32 @@ NoPage:
                 Temp = PropertiesImages(i)
                 If Temp <> "" Then
                     If Not fso.FileExists(Images & Temp) Then Temp = "missing.gif"
-                    CopyOne(Images & Temp, Target & LCase(Temp))
+                    fso.CopyFile(Images & Temp, Target & LCase(Temp))
                 End If
             Next
         End If
         If m_BackgroundImage <> "" And LCase(m_BackgroundImage) <> "none" Then
-            CopyOne(UserProjectsFolder & "\" & m_BackgroundImage, Folder & "\" & m_BackgroundImage)
+            fso.CopyFile(UserProjectsFolder & "\" & m_BackgroundImage, Folder & "\" & m_BackgroundImage)
         End If
         If m_ProgramType = 3 Then
             For Each Temp In New String() {"scroller_up.gif", "scroller_up_button.gif", "scroller_down.gif", "scroller_down_button.gif"}
-                CopyOne(Images & Temp, Target & Temp)
+                fso.CopyFile(Images & Temp, Target & Temp)
             Next
         End If
         If m_ProgramType = 4 Then
             For Each Temp In New String() {"1a.gif", "2a.gif", "3a.gif", "bulb.gif", "money2.gif", "p1.gif", "p2.gif", "p3.gif", "p4.gif", "p5.gif", "play1.gif", "play2.gif", "quest.gif", "w1.gif", "w2.gif", "w3.gif", "w4.gif", "w5.gif", "w6.gif", "img6.gif"}
-                CopyOne(Images & Temp, Target & Temp)
+                fso.CopyFile(Images & Temp, Target & Temp)
             Next
         End If
-        If SQClassic And My.Settings.PrintCert Then CopyOne(Images & "seal.gif", Target & "seal.gif")
+        If SQClassic And My.Settings.PrintCert Then fso.CopyFile(Images & "seal.gif", Target & "seal.gif")
         For Each Temp In New String() {"arrow1.gif", "correct.gif", "incorrect.gif", "f.gif", "missing.gif", "info.gif"}
-            CopyOne(Images & Temp, Target & Temp)
+            fso.CopyFile(Images & Temp, Target & Temp)
         Next
         Temp = UserProjectsFolder & "\Resources\Sounds\tt.wav"
         File.SetAttributes(Temp, File.GetAttributes(Temp) And Not FileAttributes.ReadOnly)
-        CopyOne(Temp, Folder & "\Resources\Sounds\tt.wav")
-        If m_SoundOne <> "" And LCase(m_SoundOne) <> "none" Then CopyOne(UserProjectsFolder & "\" & m_SoundOne, Folder & "\" & m_SoundOne)
-        If m_SoundTwo <> "" And LCase(m_SoundTwo) <> "none" Then CopyOne(UserProjectsFolder & "\" & m_SoundTwo, Folder & "\" & m_SoundTwo)
-    End Sub
-
-    ''' <summary>
-    ''' A file saved into the projects folder itself is already in place.
-    ''' </summary>
-    Private Sub CopyOne(ByVal Source As String, ByVal Destination As String)
-        Dim fso As New Scripting.FileSystemObject
-        If Path.GetFullPath(Replace(Source, "\", "/")) = Path.GetFullPath(Replace(Destination, "\", "/")) Then Exit Sub
-        fso.CopyFile(Source, Destination, True)
+        fso.CopyFile(Temp, Folder & "\Resources\Sounds\tt.wav")
+        If m_SoundOne <> "" And LCase(m_SoundOne) <> "none" Then fso.CopyFile(UserProjectsFolder & "\" & m_SoundOne, Folder & "\" & m_SoundOne)
+        If m_SoundTwo <> "" And LCase(m_SoundTwo) <> "none" Then fso.CopyFile(UserProjectsFolder & "\" & m_SoundTwo, Folder & "\" & m_SoundTwo)
     End Sub
 
 End Class
