@@ -73,7 +73,7 @@ Public Class BaseForm
             ' contains several names.
             If InStr(DefaultBrowser, "firefox", CompareMethod.Text) > 0 Then
                 m_DefaultBrowser.LaunchPattern = "exe -url ""location"""
-            ElseIf InStr(DefaultBrowser, "ieexplore", CompareMethod.Text) > 0 Then
+            ElseIf InStr(DefaultBrowser, "iexplore", CompareMethod.Text) > 0 Then
                 m_DefaultBrowser.LaunchPattern = "exe -nohome ""location"""
             ElseIf InStr(DefaultBrowser, "netscp", CompareMethod.Text) > 0 Then
                 m_DefaultBrowser.LaunchPattern = "exe -url ""location"""
@@ -226,7 +226,7 @@ Public Class BaseForm
 
         MyBrowserIE = False
 
-        If InStr(item.Text, "Internet Explorer", CompareMethod.Binary) <> 0 Then MyBrowserIE = False
+        If InStr(item.Text, "Internet Explorer", CompareMethod.Binary) <> 0 Then MyBrowserIE = True
 
         ViewerSelected = True
         ClassicView()
@@ -339,9 +339,13 @@ Public Class BaseForm
                     SaveOption = 0
                     TempHTMLFile = CurrentQuizObject.SavedFileToLocation
                     Dim yy = HTMLEditor
-                    ' This needs a default browser to have been found at load time. Otherwise
-                    ' m_DefaultBrowser is Nothing here, and this path has no Try.
-                    m_DefaultBrowser.Launch(TempHTMLFile)
+                    ' Without a default browser found at load time, m_DefaultBrowser is Nothing
+                    ' here and the page is opened through the shell instead. This path has no Try.
+                    If m_DefaultBrowser Is Nothing Then
+                        Process.Start(TempHTMLFile)
+                    Else
+                        m_DefaultBrowser.Launch(TempHTMLFile)
+                    End If
                 End If
                 ViewQuizButtonAfter()
         End Select
@@ -402,7 +406,7 @@ Public Class BaseForm
     End Sub
     ''' <summary>
     ''' If the culture cannot be created, the thread keeps its previous UI culture, and the message
-    ''' names that previous culture.
+    ''' names the requested culture.
     ''' </summary>
     Public Sub SetUICulture(ByVal culture As String)
         Try
@@ -410,7 +414,7 @@ Public Class BaseForm
                 New System.Globalization.CultureInfo(culture)
         Catch
             MessageBox.Show( _
-                System.Globalization.CultureInfo.CurrentUICulture.EnglishName & _
+                culture & _
                 " unfortunately isn't supported." & vbCrLf & _
                 "At present only German and English are available " & _
                 "as options for the authoring interface.", _
