@@ -51,7 +51,9 @@ Partial Public Class FrmHTMLShow
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Dim TempHTMLContentFile As String = Path.ChangeExtension(Path.GetTempFileName(), "htm")
+        Dim TempFileName As String = Path.GetTempFileName()
+        Dim TempHTMLContentFile As String = Path.ChangeExtension(TempFileName, "htm")
+        File.Delete(TempFileName)
 
         brWeb.ShowPrintDialog()
 
