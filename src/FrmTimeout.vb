@@ -128,15 +128,19 @@ Friend Class FrmTimeout
                 ' Any exception from the request, such as a failed lookup or an HTTP error status,
                 ' is reported as a missing path.
                 tempStream = wC.OpenRead(theURL)
+                tempStream.Close()
 
                 MsgBox("The selected HTTP path exists.", MsgBoxStyle.Information, "Information")
                 verifyURL = True
             Catch ex As Exception
                 MsgBox("The selected HTTP path does not seem to exist or is invalid. Please check.", MsgBoxStyle.Information, "Information")
                 verifyURL = False
+            Finally
+                wC.Dispose()
             End Try
 		Else
             MsgBox("Not a valid URL, cannot verify the HTTP path.", MsgBoxStyle.Information, "Information")
+            wC.Dispose()
             Return False
 		End If
 	End Function
