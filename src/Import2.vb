@@ -11,15 +11,15 @@ Public Class Import2
         Dim row As String()
         ' This checks the last row, not the highlighted one. Because AllowUserToAddRows is False,
         ' RowCount - 1 is the last real row and not the new-row placeholder.
-        m_SelectedRow = DataGridView1.RowCount - 1
+        Dim lastRow As Integer = DataGridView1.RowCount - 1
         Try
             ' Lookups by "Question" and "Answer 1" rely on the names given in
             ' InitializeDataGridView, which replace the designer names Column1 to Column9.
-            If DataGridView1.Rows(m_SelectedRow).Cells("Question").Value.ToString = "" Then
+            If DataGridView1.Rows(lastRow).Cells("Question").Value.ToString = "" Then
                 MsgBox("There is no question for the present entry!")
                 Exit Sub
             End If
-            If DataGridView1.Rows(m_SelectedRow).Cells("Answer 1").Value.ToString = "" Then
+            If DataGridView1.Rows(lastRow).Cells("Answer 1").Value.ToString = "" Then
                 MsgBox("Please give at least one possible answer for the present entry!")
                 Exit Sub
             End If
@@ -90,7 +90,7 @@ Public Class Import2
         Try
             ' This clears the highlight from the previously highlighted row before the current row
             ' is highlighted.
-            If m_SelectedRow >= 0 Then
+            If m_SelectedRow >= 0 AndAlso m_SelectedRow < DataGridView1.RowCount Then
                 DataGridView1.Rows(m_SelectedRow).DefaultCellStyle = Nothing
             End If
 
@@ -307,7 +307,7 @@ add:        DataGridView1.Rows(m_SelectedRow).Cells(column).Value = ImportText
     ''' are copied back into columns 0 to 8, and index 10 equal to "Yes" deletes the row.
     ''' </summary>
     Public Function showEdit()
-        If m_SelectedRow >= 0 Then
+        If m_SelectedRow >= 0 AndAlso m_SelectedRow < DataGridView1.RowCount Then
             DataGridView1.Rows(m_SelectedRow).DefaultCellStyle = Nothing
         End If
         Try
@@ -326,6 +326,7 @@ add:        DataGridView1.Rows(m_SelectedRow).Cells(column).Value = ImportText
             myForm.RichTextBox8.Text = DataGridView1.Rows(m_SelectedRow).Cells(7).Value
             myForm.TextBox1.Text = DataGridView1.Rows(m_SelectedRow).Cells(8).Value
             myForm.ShowDialog()
+            myForm.Dispose()
             DataGridView1.Rows(m_SelectedRow).Cells(0).Value = ImporterText(1)
             DataGridView1.Rows(m_SelectedRow).Cells(1).Value = ImporterText(2)
             DataGridView1.Rows(m_SelectedRow).Cells(2).Value = ImporterText(3)
