@@ -16,6 +16,7 @@ Imports MC_Exam_Maker_Suite.mdlGlobals
 Public Class ImportWizard2
 
     Private NewQuizFileCreated As Boolean = False
+    Private Converting As Boolean = False
     Private ImportedFileName As String
     Private _valid As Boolean
     Private ds As DataSet
@@ -190,6 +191,7 @@ Public Class ImportWizard2
     End Sub
 
     Private Sub ImportButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportButton.Click
+        If Converting Then Exit Sub
         Dim htmlData As String = ""
 
         ' Text that already contains the wrapper has been converted, and a second pass would find
@@ -252,7 +254,9 @@ Public Class ImportWizard2
 
         Dim rtf As String = QuizTextBox.Text 'Buffers the readback of the quiz text
 
+        Converting = True
         htmlData = GetHtml(rtf)
+        Converting = False
 
         If htmlData = "Cancel" Then
             Exit Sub
@@ -451,10 +455,19 @@ ContinueCheck:
                                     QuestionStartIndex = 0
                                     ' The character that ends the question is not consumed here.
                                     ' It falls through to CopeWithFields and is written after the
-                                    ' closing tag, so with no empty line in between it lands
-                                    ' outside both elements.
+                                    ' closing tag, inside the answer opened below when it is
+                                    ' italic.
                                     html.Append("</Question>")
                                     StartOfAnswer = True
+                                    If currentStyle = FontStyle.Italic And Not (charater = " ") Then
+                                        If italiccount <= 6 Then
+                                            AnswerOpen = 1
+                                            html.Append("<Answer" & Trim(Str(questioncount)) & ">")
+                                            italiccount = italiccount + 1
+                                        Else
+                                            GoTo NextChar
+                                        End If
+                                    End If
                                 End If
                             ElseIf (i = 0) And AnswerOpen = 0 And (currentStyle = FontStyle.Italic Or currentStyle = FontStyle.Bold + Italic Or currentStyle = FontStyle.Italic + Underline Or currentStyle = FontStyle.Bold + Italic + Underline) Then
                                 'Start of an answer choice
@@ -707,6 +720,7 @@ NextChar:
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
+        If Converting Then Exit Sub
         QuizTextBox.Clear()
     End Sub
 

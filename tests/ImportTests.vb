@@ -110,16 +110,18 @@ Public Class ImportTests
         Dim wizard As New ImportWizard2()
         wizard.Show()
         ' Plain text is dropped, markup characters are escaped, an answer may run over several
-        ' lines until the empty line, and a question takes at most six answers.
+        ' lines until the empty line, a question takes at most six answers, and an answer may
+        ' start on the line after its question.
         wizard.QuizTextBox.Rtf = "{\rtf1\ansi {\b Is 1 < 2 & 3?}\par\par {\i a}\par\par {\i b}\par\par {\i c}\par\par " &
             "{\i d}\par\par {\i e}\par\par {\i f}\par\par {\i g}\par\par A plain remark\par\par " &
-            "{\b Next?}\par\par {\i one}\par {\i line+}\par\par }"
+            "{\b Next?}\par\par {\i one}\par {\i line+}\par\par {\b Last?}\par {\i yes}\par\par }"
         Dim html As String = wizard.GetHtml(wizard.QuizTextBox.Text)
         wizard.Hide()
 
         Assert.Equal("<Question>Is 1 &lt; 2 &amp; 3?</Question>" &
                      "<Answer0>a</Answer0><Answer0>b</Answer0><Answer0>c</Answer0><Answer0>d</Answer0><Answer0>e</Answer0><Answer0>f</Answer0>" &
-                     "<Question>Next?</Question><Answer1>oneline+</Answer1>", html)
+                     "<Question>Next?</Question><Answer1>oneline+</Answer1>" &
+                     "<Question>Last?</Question><Answer2>yes</Answer2>", html)
     End Sub
 
     <Fact>
