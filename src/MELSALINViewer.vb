@@ -285,6 +285,7 @@ Public Class MELSALINViewer
         End If
 
         Reduce(0.6)
+        If img Is Nothing Then Exit Function
         System.Windows.Forms.Application.DoEvents()
         filename = My.Computer.FileSystem.GetName(Me.Label1.Text)
         ' The source already lies in the images folder, so the scaled copy gets a new name and
@@ -294,6 +295,7 @@ Public Class MELSALINViewer
             filename = filename.Replace(".", "-mini.")
         End If
         ToFile(UserProjectsFolder & "\Resources\Images\" & filename)
+        If img Is Nothing Then Exit Function
         Me.SelectedThumbnail = UserProjectsFolder & "\Resources\Images\" & filename
         Me.DialogResult = DialogResult.OK
         Me.Close()
@@ -309,6 +311,7 @@ Public Class MELSALINViewer
         shortName = filename.Substring(filename.LastIndexOf("\") + 1)
         Me.LblName.Text = shortName
         FromFile(filename)
+        If img Is Nothing Then Exit Sub
         Dim orientation As String
         Dim factor1 As Integer
         Dim factor2 As Integer
@@ -375,6 +378,7 @@ Public Class MELSALINViewer
             img = mdlFileAccess.GetImageFromFile(filename)
             Me.picPhoto.Image = img
         Catch ex As Exception
+            img = Nothing
             MessageBox.Show("The error " & ex.Message & " occurred. Please send an email report to support@helpdesk.example if you want to have this problem fixed.", "Error Occurred")
         End Try
     End Sub
@@ -410,7 +414,9 @@ Public Class MELSALINViewer
             Dim fs As New System.IO.FileStream(filename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
             fs.Write(bytes, 0, bytes.Length)
             fs.Close()
-        Catch
+        Catch ex As Exception
+            MessageBox.Show("The error " & ex.Message & " occurred.", "Error Occurred")
+            img = Nothing
         End Try
 
     End Sub
@@ -421,9 +427,12 @@ Public Class MELSALINViewer
     End Sub
     Private Sub ReduceTwo(ByVal factor As Double)
 
-        ' Image.FromFile keeps the source file locked while this image is alive. It stays shown in
+        ' The preview is a copy, so the source file is not held open. It stays shown in
         ' picPhoto.
-        Dim previewImage As Image = Image.FromFile(Me.Label1.Text)
+        Dim previewImage As Image
+        Using sourceImage As Image = Image.FromFile(Me.Label1.Text)
+            previewImage = New Bitmap(sourceImage)
+        End Using
 
         Me.picPhoto.Image = previewImage
 
@@ -456,9 +465,10 @@ Public Class MELSALINViewer
 
         Try
             'Create image object
-            Dim ImageObject As System.Drawing.Image = System.Drawing.Image.FromFile(Filename)
+            Using ImageObject As System.Drawing.Image = System.Drawing.Image.FromFile(Filename)
 
-            ImageObject.Save(NewFilename, DesiredFormat)
+                ImageObject.Save(NewFilename, DesiredFormat)
+            End Using
 
         Catch ex As Exception
             'Rethrow any exceptions
