@@ -49,9 +49,25 @@ Module MHTMLSupport
 			Exit Sub
 		End If
 		
-		' The page to embed is the last entry in the list. Subfolders are walked before a folder's
-		' own files, so this is the last file GetFiles returns for the base folder when that
-		' folder holds any files.
+		' The page to embed is the last htm or html file GetFiles returns for the base folder. It
+		' is moved to the last entry in the list.
+		Dim strPage As String = ""
+		Dim VarBaseFile As String
+		Dim iPage As Integer
+		Dim tPage As tFileID
+		For Each VarBaseFile In System.IO.Directory.GetFiles(strBasePath)
+			If LCase(FSO.GetExtensionName(VarBaseFile)) = "html" Or LCase(FSO.GetExtensionName(VarBaseFile)) = "htm" Then strPage = VarBaseFile
+		Next VarBaseFile
+		If strPage = "" Then
+			MsgBox("There is no htm or html page in the Base path.", MsgBoxStyle.Critical, "Missing Page")
+			Exit Sub
+		End If
+		For iPage = 1 To UBound(strFileList)
+			If strFileList(iPage).strFileNamePath = strPage Then Exit For
+		Next iPage
+		tPage = strFileList(iPage)
+		strFileList(iPage) = strFileList(UBound(strFileList))
+		strFileList(UBound(strFileList)) = tPage
 		sMakeMHtmlFile(strFileList(UBound(strFileList)).strFileNamePath, strOutPutPathAndTempFileName)
 		
 	End Sub
@@ -261,8 +277,8 @@ Module MHTMLSupport
         lDataSize = UBound(bData)
 
         ' lDataSize is the last index, not the length. For 100 bytes it is 99, so CInt(148.5)
-        ' gives an upper bound of 148.
-        ReDim bEncoded(CInt(1.5 * lDataSize))
+        ' plus 8 gives an upper bound of 156.
+        ReDim bEncoded(CInt(1.5 * lDataSize) + 8)
         Dim i As Integer
         Dim lCurrentPos As Integer
         Dim strHex As String
@@ -270,7 +286,7 @@ Module MHTMLSupport
 
         For i = 0 To lDataSize
 
-            If bData(i) > 255 Then
+            If bData(i) > 126 Then
                 ' FirstEncoding
                 bEncoded(lCurrentPos) = System.Text.Encoding.ASCII.GetBytes("=")(0)
                 lCurrentPos = lCurrentPos + 1
@@ -339,9 +355,10 @@ Module MHTMLSupport
                 bEncoded(lCurrentPos) = bData(i)
                 lCurrentPos = lCurrentPos + 1
             End If
-            ' Checked after every input byte, growing by half the input size.
-            If lCurrentPos + 3 >= UBound(bEncoded) Then
-                ReDim Preserve bEncoded(UBound(bEncoded) + (lDataSize \ 2))
+            ' Checked after every input byte, growing by half the input size plus room for one
+            ' escape and one break.
+            If lCurrentPos + 6 >= UBound(bEncoded) Then
+                ReDim Preserve bEncoded(UBound(bEncoded) + (lDataSize \ 2) + 6)
             End If
 
             ' The test uses the offset in the whole buffer, not a column. Steps are 1 or 3 bytes,

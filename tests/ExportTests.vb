@@ -132,6 +132,7 @@ Public Class ExportTests
     Public Sub WebArchiveHoldsThePageAndItsPictureAndKeepsTheAllowedTries()
         Dim quiz As clsMCQuiz = ThreeQuestions()
         quiz.AllowedTries = 2
+        quiz.m_Question(1) = "Capital of España?"
         Dim Folder As String = UserProjectsFolder & "/export"
         Directory.CreateDirectory(Folder)
         SaveOption = 3
@@ -141,6 +142,8 @@ Public Class ExportTests
         Dim Archive As String = File.ReadAllText(Folder & "/Capitals.mht").Replace("=" & vbCrLf, "")
         Assert.Contains("Content-Location: file:///C:/html/temp.html", Archive)
         Assert.Contains("Capital of France", Archive)
+        ' Bytes above 126 are escaped as =XX.
+        Assert.Contains("Espa=C3=B1a", Archive)
         Assert.Contains("Content-Location: file:///C:/html/Resources/Images/paris.gif", Archive)
         Assert.Contains(Convert.ToBase64String(File.ReadAllBytes(UserProjectsFolder & "/Resources/Images/paris.gif")).Substring(0, 60), Archive)
         ' The archive's page allows no retries, the quiz keeps its own.
