@@ -355,7 +355,7 @@ Module MdlAnchorsandCleanUp
         text = targetString
 
         targetString = text
-        insertString = "<!--EXTRABUTTONS Place--><!--***SLIDE Menu DHTML place-->"
+        insertString = "<!--EXTRABUTTONS Place--> <!--***SLIDE Menu DHTML place-->"
         targetString = Replace(targetString, insertString, "")
         text = targetString
 
@@ -1439,7 +1439,7 @@ Module MdlAnchorsandCleanUp
 
 
         targetString = text
-        insertString = "//***SOUNDPLACE***"""
+        insertString = "//***SOUNDPLACE***"
         targetString = Replace(targetString, insertString, "")
         text = targetString
 
