@@ -155,6 +155,22 @@ Public Class MoveQuestions
             MsgBox("There was an error importing question " & Str(NewCount) & _
                 vbCrLf & "Please check the entries in the original quiz." & vbCrLf & vbCrLf & _
                 "The error description is:" & vbCrLf & ex.Message, vbOKOnly, "Error importing questions")
+            ' Put back the rows already written so the quiz keeps its original order and length.
+            For K As Integer = 0 To NewCount
+                MCQuizObj.m_Question(K) = XQuestion(K)
+                MCQuizObj.m_Answers(K) = XAnswers(K)
+                MCQuizObj.m_CorrectAnswer(K) = XCorrectAnswer(K)
+                MCQuizObj.m_WrittenAnswer(K) = XWrittenAnswer(K)
+                MCQuizObj.m_Hints(K) = XHints(K)
+                MCQuizObj.m_Images(K) = XImages(K)
+                QuestionExplanation(K) = XQuestionExplanation(K)
+                MCQuizObj.m_Critical(K) = XCritical(K)
+                MultiAnswers(K) = XMultiAnswers(K)
+                For J As Integer = 0 To 7
+                    AnsTips(J, K) = XAnsTips(J, K)
+                Next
+            Next
+            Exit Sub
         End Try
 
         ContinueSub = 0
