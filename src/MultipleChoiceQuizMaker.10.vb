@@ -698,9 +698,9 @@ Partial Public Class MultipleChoiceQuizMaker
             frm = Nothing
             Exit Sub
         End If
-        ' Color.Name gives a known name such as "Red", or an eight-digit hex ARGB string for a
-        ' custom colour.
-        MCQuizObj.FontColour = frm.Color.Name
+        ' ColorTranslator.ToHtml gives a known name such as "Red", or "#RRGGBB" for a custom
+        ' colour.
+        MCQuizObj.FontColour = ColorTranslator.ToHtml(frm.Color)
         MCQuizObj.FontSize = frm.Font.Size
         MCQuizObj.FontType = frm.Font.Name
 
@@ -751,8 +751,8 @@ Partial Public Class MultipleChoiceQuizMaker
             Exit Sub
         End If
 
-        MCQuizObj.FontColour = frm.Color.Name
-        My.Settings.FontColour = frm.Color.Name
+        MCQuizObj.FontColour = ColorTranslator.ToHtml(frm.Color)
+        My.Settings.FontColour = ColorTranslator.ToHtml(frm.Color)
         MCQuizObj.FontSize = frm.Font.Size
         MCQuizObj.FontType = frm.Font.Name
         ' Bold in the dialog is used to carry the partial matching choice.
@@ -770,13 +770,10 @@ Partial Public Class MultipleChoiceQuizMaker
         If frm.Font.Italic Then
             '*Use fontstyle to contain fuzzy logic
             MCQuizObj.FontStyle = True
-            ' My.Settings.PartialMatching is written again in this If, so the saved value ends up
-            ' following Italic, not Bold. MCQuizObj.PartialMatching still follows Bold.
-            My.Settings.PartialMatching = True
+            ' Both the saved and the in-memory PartialMatching follow Bold.
         Else
             '*Use fontstyle to contain fuzzy logic
             MCQuizObj.FontStyle = False
-            My.Settings.PartialMatching = False
         End If
         My.Settings.quizFontColor = frm.Color
         My.Settings.quizFontSize = frm.Font.Size
