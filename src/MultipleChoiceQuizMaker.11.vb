@@ -49,7 +49,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 ' On screens at most 600 pixels high, growth is refused once the result would
                 ' exceed 124, for example 120 + 10 = 130. Width uses the same rule with a cap of
                 ' 218.
-                If ImageCalibre < 601 And (pbPreview.Height + 10) > 124 Then Exit Sub 'temporary fix
+                If ImageCalibre < 601 And (pbPreview.Height + 10) > 124 Then pict.Dispose() : Exit Sub 'temporary fix
                 pbPreview.Height = pbPreview.Height + 10
                 ' A divisor of 1 keeps the thumbnail at the full image size. Only the PictureBox
                 ' is resized.
@@ -58,7 +58,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 dividby = 1
                 pbPreview.Height = pbPreview.Height - 10
             Case "btnIncreaseWidth"
-                If ImageCalibre < 601 And (pbPreview.Width + 10) > 218 Then Exit Sub 'temporary fix
+                If ImageCalibre < 601 And (pbPreview.Width + 10) > 218 Then pict.Dispose() : Exit Sub 'temporary fix
                 pbPreview.Width = pbPreview.Width + 10
                 dividby = 1
             Case "btnReduceWidth"
@@ -71,7 +71,10 @@ Partial Public Class MultipleChoiceQuizMaker
         thumbWidth = pict.Width / dividby
         thumbHeight = pict.Height / dividby
         g = pbPreview.CreateGraphics
+        Dim fullPict As Image = pict
         pict = pict.GetThumbnailImage(thumbWidth, thumbHeight, ImageAbortHandler, System.IntPtr.Zero)
+        fullPict.Dispose()
+        If pbPreview.Image IsNot Nothing Then pbPreview.Image.Dispose()
         pbPreview.Image = pict
 
         g.Dispose()
@@ -282,7 +285,7 @@ Carryon:
         Dim lenval As Integer, strtester As String
         Dim Counter As Integer, filenameonly As String, nr As MessageFormOK
         filenameonly = objFSO.GetFileName(MEDFileName)
-        chr1 = filenameonly.Chars(2)
+        If Len(filenameonly) > 2 Then chr1 = filenameonly.Chars(2)
         For Counter = 0 To Len(filenameonly) - 1
             chr1 = filenameonly.Chars(Counter)
             ' Codes above 124 include '}' and '~' as well as all non-ASCII letters. The warning
@@ -305,7 +308,7 @@ Carryon:
 
         ' The test matches ".mov" anywhere in the full path, not only in the extension. The same
         ' applies to the ".swf", ".wmv" and ".wma" tests below.
-        If InStr(MEDFileName, ".mov") <> 0 Then ' route via Quicktime movie player
+        If InStr(MEDFileName, ".mov", CompareMethod.Text) <> 0 Then ' route via Quicktime movie player
             Try
                 ss = New String(" "c, 255)
                 l = FindExecutable(MEDFileName, vbNullString, ss)
@@ -335,7 +338,7 @@ Carryon:
             ' following If, whose Else branch opens MediaForm a second time for the same file.
             GoTo suite
         End If
-        If InStr(MEDFileName, ".swf") <> 0 Then ' route via Shockwave Flash Object - load external swf file
+        If InStr(MEDFileName, ".swf", CompareMethod.Text) <> 0 Then ' route via Shockwave Flash Object - load external swf file
             Try
                 Dim FlashForm As New frmMainSWF
                 MEDIncluded = False
@@ -445,7 +448,10 @@ suite:  If MEDIncluded = False Then MEDFileName = ""
             thumbWidth = img.Width / dividby
             thumbHeight = img.Height / dividby
             g = pbMain.CreateGraphics
+            Dim fullImg As Image = img
             img = img.GetThumbnailImage(thumbWidth, thumbHeight, ImageAbortHandler, System.IntPtr.Zero)
+            fullImg.Dispose()
+            If pbPreview.Image IsNot Nothing Then pbPreview.Image.Dispose()
             pbPreview.Image = img
             PanelHide.Visible = False
             g.Dispose()
@@ -634,7 +640,7 @@ suite:  If MEDIncluded = False Then MEDFileName = ""
         Next
 
         ' Any exception while writing the file or showing the finder dialog ends the handler with
-        ' no message and no navigation.
+        ' its message shown and no navigation.
         Try
             butPath = UserProjectsFolder
             FileBxht = butPath & "\tempques.txt"
@@ -653,7 +659,8 @@ suite:  If MEDIncluded = False Then MEDFileName = ""
                 SelectedQuestion += 1
                 CarryOn = GoToSelectedQuestion(SelectedQuestion)
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
