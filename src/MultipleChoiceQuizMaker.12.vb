@@ -85,6 +85,7 @@ Partial Public Class MultipleChoiceQuizMaker
                         originalImage = GetImageFromFile(MCQuizObj.Image(Me.m_CurrentQuestion - 1).Path)
                         ImageMaxHeight = originalImage.Height
                         ImageMaxWidth = originalImage.Width
+                        originalImage.Dispose()
                         originalImage = Nothing
                     End If
                     ImageBorder = MCQuizObj.Image(Me.m_CurrentQuestion - 1).Border
@@ -326,6 +327,7 @@ Partial Public Class MultipleChoiceQuizMaker
             PanelHide.Visible = False
             GFX.Dispose()
         End If
+        GFX.Dispose()
     End Sub
 
     Private Function FTP2() As Boolean
@@ -488,11 +490,13 @@ Partial Public Class MultipleChoiceQuizMaker
         End If
 
 
-        ' No width rule applied, so the saved size and location are applied again, replacing any
-        ' 10,10 position set above.
+        ' No width rule applied, so the saved size is applied again, and the saved location
+        ' unless the 10,10 position was set above.
         If Flag = False Then
             Size = My.Settings.MultipleChoiceQuizMakerSize
-            Location = My.Settings.MultipleChoiceQuizMakerLocation
+            If Me.Location <> New Point(10, 10) Then
+                Location = My.Settings.MultipleChoiceQuizMakerLocation
+            End If
             If Me.Height > intScreenHeight Then
                 Me.Height = intScreenHeight - 10
             End If
@@ -631,6 +635,7 @@ Partial Public Class MultipleChoiceQuizMaker
         Catch
         End Try
 
+        GFX.Dispose()
     End Sub
 
 
