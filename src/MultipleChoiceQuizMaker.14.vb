@@ -303,8 +303,8 @@ RestoreSettings:
         Dim FD1 As New FontDialog
         Dim FontO As New System.Drawing.Font(MCQuizObj.FontType, MCQuizObj.FontSize)
         Dim FontC As New System.Drawing.ColorConverter
-        ' ColorConverter parses the stored name, for example "black". Color.Name gives back a
-        ' known name, or hex ARGB such as "ff336699" for other colours.
+        ' ColorConverter parses the stored name, for example "black". ColorTranslator.ToHtml gives
+        ' back a known name, or "#RRGGBB" such as "#336699" for other colours.
         Dim FCOL As System.Drawing.Color = FontC.ConvertFromString(MCQuizObj.FontColour)
         Dim Result As DialogResult
         With FD1
@@ -326,8 +326,8 @@ RestoreSettings:
             FD1 = Nothing
             Exit Sub
         End If
-        MCQuizObj.FontColour = FD1.Color.Name
-        My.Settings.FontColour = FD1.Color.Name
+        MCQuizObj.FontColour = System.Drawing.ColorTranslator.ToHtml(FD1.Color)
+        My.Settings.FontColour = System.Drawing.ColorTranslator.ToHtml(FD1.Color)
         MCQuizObj.FontSize = CInt(FD1.Font.Size)
         MCQuizObj.FontType = FD1.Font.Name
         If FD1.Font.Bold = True Then
@@ -339,10 +339,8 @@ RestoreSettings:
         End If
         If FD1.Font.Italic = True Then
             MCQuizObj.FontStyle = True
-            My.Settings.PartialMatching = True
         Else
             MCQuizObj.FontStyle = False
-            My.Settings.PartialMatching = False
         End If
         My.Settings.quizFontColor = FD1.Color
         My.Settings.quizFontSize = CInt(FD1.Font.Size)
