@@ -164,6 +164,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 Else
                     LblReference.Font = LblQuizNameDesc.Font
                 End If
+                g.Dispose()
 
                 ' Each row adds label height + 17 to the scroll area. The textbox and label
                 ' advance by label height + 16.
