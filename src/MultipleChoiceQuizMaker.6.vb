@@ -221,6 +221,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 End If
 
                 msgOK.ShowDialog()
+                msgOK.Dispose()
                 SaveOption = 150
                 Exit Sub
 
@@ -275,6 +276,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 msg.Label1.Text = m
 
                 msg.ShowDialog()
+                msg.Dispose()
 
 
             End If
@@ -415,6 +417,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 Dim s As System.Drawing.Image = GetImageFromFile(MCQuizObj.Image(m_CurrentQuestion - 1).Path)
                 ImageMaxHeight = s.Height
                 ImageMaxWidth = s.Width
+                s.Dispose()
                 s = Nothing
             End If
             Dim xborder As Integer = MCQuizObj.Image(m_CurrentQuestion - 1).Border
@@ -450,6 +453,7 @@ Partial Public Class MultipleChoiceQuizMaker
                 pbPreview.Width = MCQuizObj.Image(m_CurrentQuestion - 1).Width
                 OriginalImageSize.Visible = False
             End If
+            pbPreview.Image = GetImageFromFile(MCQuizObj.Image(m_CurrentQuestion - 1).Path)
             CurrentPicture = MCQuizObj.Image(m_CurrentQuestion - 1).Path
 
             PanelHide.Visible = False
