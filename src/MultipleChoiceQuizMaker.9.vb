@@ -491,6 +491,8 @@ NextLable:
         If ReleaseMe = False Then
             ReleaseMe = True
             myForm = Nothing
+            My.Settings.RegStart = xyz
+            My.Settings.Save()
             Exit Sub
         End If
 
@@ -576,7 +578,7 @@ gonow:
         If Me.ActiveControl.Name = "txtQuizTitle" Then txtQuizTitle.Paste()
         If Me.ActiveControl.Name = "txtQuestion" Then txtQuestion.Paste()
 
-        ' Only answer boxes 1 to 7 are matched here.
+        ' Answer boxes 1 to 7 are matched here, and any later boxes in the loop below.
         If Me.ActiveControl.Name = "txtAnswer_1" Then m_Textfields(0).Paste()
         If Me.ActiveControl.Name = "txtAnswer_2" Then m_Textfields(1).Paste()
         If Me.ActiveControl.Name = "txtAnswer_3" Then m_Textfields(2).Paste()
@@ -584,6 +586,11 @@ gonow:
         If Me.ActiveControl.Name = "txtAnswer_5" Then m_Textfields(4).Paste()
         If Me.ActiveControl.Name = "txtAnswer_6" Then m_Textfields(5).Paste()
         If Me.ActiveControl.Name = "txtAnswer_7" Then m_Textfields(6).Paste()
+
+        Dim lp As Integer
+        For lp = 7 To m_Textfields.Length - 1
+            If Me.ActiveControl.Name = "txtAnswer_" & lp + 1 Then m_Textfields(lp).Paste()
+        Next
 
     End Sub
 
