@@ -122,6 +122,7 @@ Partial Public Class clsMCQuiz
                 ' When ReleaseMe is False the work ends here, before any file is staged or
                 ' BackGroundWorkerSuccess is changed.
                 If ReleaseMe = False Then
+                    SaveOption = opt
                     Exit Sub
                 End If
                 SaveOption = opt
@@ -448,9 +449,9 @@ Partial Public Class clsMCQuiz
 
                 EBookWorker.ReportProgress(10)
                 Threading.Thread.Sleep(100)
-                ' The message is matched only when it contains "permissiondenied" with no space.
+                ' The message is matched only when it contains "permission denied".
                 ' Every other error shows its own text.
-                If InStr(LCase(ex.Message), "permissiondenied", CompareMethod.Binary) <> 0 Then
+                If InStr(LCase(ex.Message), "permission denied", CompareMethod.Binary) <> 0 Then
                     MsgBox("The folder you have chosen or one of its sub-folders is either write protected or you do not have the necessary user priveleges to use it as a quiz export location." & vbCrLf & "Please check or select an alternatice destination for your quiz.", MsgBoxStyle.Information, "Multiple Choice Quiz Maker")
                 Else
 
