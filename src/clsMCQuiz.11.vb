@@ -37,10 +37,10 @@ Partial Public Class clsMCQuiz
                 ans = ""
             Else
                 pos2 = InStr(answerpic, "*PE*")
-                ' The length pos2 - 5 fits only when exactly one character, the size code, comes
-                ' before *P*. For example, "3*P*a.gif*PE*" gives pos 2 and pos2 10, so Mid takes 5
-                ' characters from position 5 and returns "a.gif".
-                ans = Mid(answerpic, pos + 3, (pos2 - 5))
+                ' The length pos2 - pos - 3 is the span between the markers. For example,
+                ' "3*P*a.gif*PE*" gives pos 2 and pos2 10, so Mid takes 5 characters from
+                ' position 5 and returns "a.gif".
+                ans = Mid(answerpic, pos + 3, (pos2 - pos - 3))
             End If
             If ans = "" Then GoTo nextpic '001
 
@@ -101,6 +101,7 @@ Partial Public Class clsMCQuiz
             Dim im As New Bitmap(UserProjectsFolder & "\Resources\Images\" & ans)
             w = im.Width
             h = im.Height
+            im.Dispose()
             If w > 600 Then w = 600
             If h > 400 Then h = 400
             If Template <> 1 Then
@@ -236,7 +237,7 @@ nextpic:
                 ans = ""
             Else
                 pos2 = InStr(answerpic, "*PE*")
-                ans = Mid(answerpic, pos + 3, (pos2 - 5))
+                ans = Mid(answerpic, pos + 3, (pos2 - pos - 3))
             End If
             If ans = "" Then GoTo nextpic '001
 
@@ -287,6 +288,7 @@ nextpic:
             Dim im As New Bitmap(UserProjectsFolder & "\Resources\Images\" & ans)
             w = im.Width
             h = im.Height
+            im.Dispose()
             If w > 600 Then w = 600
             If h > 400 Then h = 400
             If Template <> 1 Then
