@@ -12,8 +12,7 @@ Partial Public Class clsMCQuiz
 
     ''' <summary>
     ''' Checks every file the exam needs and stops at the first one missing. Returns "ok" when all
-    ''' are found. For the background, the fixed resource images, tt.wav and the two sounds, it
-    ''' returns the full path of the missing file.
+    ''' are found, and otherwise the path of the missing file.
     ''' </summary>
     Public Function CheckFilesPresent() As String
         Dim i As Integer
@@ -28,8 +27,8 @@ Partial Public Class clsMCQuiz
             For i = 0 To UBound(Me.m_Images)
                 LocalImageThatWeNeed = Me.m_Images(i).Path
                 Temp = LocalImageThatWeNeed
-                ' "none" matches in any case.
-                If LCase(LocalImageThatWeNeed) = "none" Then
+                ' "none" in any case, or an empty path, means no picture.
+                If LCase(LocalImageThatWeNeed) = "none" Or LocalImageThatWeNeed = "" Then
                     'Do nothing, will catch it in final test
                 Else
                     MediaType = GetMediaType(LocalImageThatWeNeed)
@@ -42,6 +41,7 @@ Partial Public Class clsMCQuiz
                         LocalImageThatWeNeed = LocalImageThatWeNeed & MediaType
                     End If
                     If Not FILESYSTEMOBJECT.FileExists(LocalImageThatWeNeed) Then
+                        ReturnResult = LocalImageThatWeNeed
                         GoTo RETURNTHISONE
                     End If
                 End If
@@ -57,6 +57,7 @@ Partial Public Class clsMCQuiz
                 ' Names are relative to Resources\Images.
                 If LocalImageThatWeNeed <> "" And LocalImageThatWeNeed <> vbNullString Then
                     If Not FILESYSTEMOBJECT.FileExists(UserProjectsFolder & "\Resources\Images\" & LocalImageThatWeNeed) Then
+                        ReturnResult = UserProjectsFolder & "\Resources\Images\" & LocalImageThatWeNeed
                         GoTo RETURNTHISONE
                     End If
                 End If
@@ -269,7 +270,7 @@ RETURNTHISONE:
         Try
             ' Replaces the script variable quiztitle with the trimmed title as a quoted literal.
             ' An error here is ignored and the text is left without the title.
-            ModifyQuizTextGather2 = "window.document.forms.host.QN.value='" & Trim(Me.m_QuizTitle) & "';"
+            ModifyQuizTextGather2 = "window.document.forms.host.QN.value='" & Replace(Replace(Trim(Me.m_QuizTitle), "\", "\\"), "'", "\'") & "';"
             QRMString = Replace(QRMString, "window.document.forms.host.QN.value=quiztitle;", ModifyQuizTextGather2)
         Catch
         End Try
