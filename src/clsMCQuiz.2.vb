@@ -563,7 +563,7 @@ Partial Public Class clsMCQuiz : Implements IMCQuiz
                             ' stored text. A "*x*" marker splits the answer from its tip. For
                             ' example "Lyon*x*Not the capital" stores the answer "Lyon".
                             If Mid(AnswerForFile, StringStartPosition, 1) = "+" Then
-                                AnswerForFile = Mid(xmlNode.FirstChild.Value, 1, StringStartPosition - 1)
+                                AnswerForFile = Mid(AnswerForFile, 1, StringStartPosition - 1)
                             End If
                             StringStartPosition = InStr(xmlNode.FirstChild.Value, "*x*")
                             If StringStartPosition <> Nothing Then

@@ -85,7 +85,7 @@ Public Class QuizFileTests
             "<Hint>no</Hint><Hint>Think small</Hint>" &
             "<CorrectAnswer>2</CorrectAnswer><CorrectAnswer>1</CorrectAnswer>" &
             "<Answer0>Lyon*x*Not the capital</Answer0><Answer0>Paris</Answer0><Answer0>Marseille</Answer0>" &
-            "<Answer1>2</Answer1><Answer1>3</Answer1><Answer1>4</Answer1>" &
+            "<Answer1> 2+ </Answer1><Answer1>3</Answer1><Answer1>4</Answer1>" &
             "<WrittenAnswer>False</WrittenAnswer><WrittenAnswer>False</WrittenAnswer>" &
             "<Critical>0</Critical><Critical>0</Critical>" &
             "<ImageElement><ImageProperty>none</ImageProperty><ImageProperty>0</ImageProperty><ImageProperty>0</ImageProperty>" &
@@ -105,6 +105,8 @@ Public Class QuizFileTests
         Assert.Equal("Lyon", quiz.Answers(0, 0))
         Assert.Equal("Not the capital", AnsTips(0, 0))
         Assert.Equal("4", quiz.Answers(1, 2))
+        ' The "+" that marks a correct answer is dropped with the spaces around it.
+        Assert.Equal("2", quiz.Answers(1, 0))
         ' A picture missing from Resources/Images is dropped.
         Assert.Equal("none", quiz.Image(1).Path)
     End Sub
