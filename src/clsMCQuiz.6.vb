@@ -79,6 +79,7 @@ Partial Public Class clsMCQuiz
         Try
 
             Dim x As Integer
+            Dim BlanksBeforeCorrect As Integer = 0
             Dim AnswerTemp() As structAnswer
             Dim AnswerTemp2() As structAnswer
             AnswerTemp = m_Answers(QuestionIndex)
@@ -94,6 +95,8 @@ Partial Public Class clsMCQuiz
                         ReDim Preserve AnswerTemp2(UBound(AnswerTemp2) + 1)
                     End If
                     AnswerTemp2(UBound(AnswerTemp2)).Answer = AnswerTemp(x).Answer
+                ElseIf x + 1 < m_CorrectAnswer(QuestionIndex) Then
+                    BlanksBeforeCorrect += 1
                 End If
             Next x
 
@@ -101,7 +104,7 @@ Partial Public Class clsMCQuiz
             Erase AnswerTemp2
             Erase AnswerTemp
 
-            m_CorrectAnswer(QuestionIndex) = m_CorrectAnswer(QuestionIndex)
+            m_CorrectAnswer(QuestionIndex) = m_CorrectAnswer(QuestionIndex) - BlanksBeforeCorrect
             ' The correct answer is 1-based. For example, with 4 answers and 2 blanks, UBound is
             ' 1, so a correct answer of 4 becomes 2.
             If m_CorrectAnswer(QuestionIndex) > UBound(m_Answers(QuestionIndex)) + 1 Then
