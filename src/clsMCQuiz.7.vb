@@ -690,7 +690,7 @@ ForMulti:
             ' m_WrittenAnswer is rebuilt from scratch from the tip comparison, replacing what the
             ' correct-answer loop stored.
             m_WrittenAnswer = Nothing
-            For Bad = 0 To n
+            For Bad = 0 To n - 1
 
 
                 If Tips(Bad) = PossAns(Bad) Then
@@ -728,6 +728,20 @@ NoMulti:
                 strTempY = Mid(ReadFile, p, 1)
                 PossAns(n) = strTempY
                 Tips(n) = strTempY
+                CorrectAns(n) = InStr("abcdefg", strTempY)
+                If CorrectAns(n) = 0 Then CorrectAns(n) = 1
+                If IsNothing(m_CorrectAnswer) Then
+                    ReDim m_CorrectAnswer(0)
+                Else
+                    ReDim Preserve m_CorrectAnswer(UBound(m_CorrectAnswer) + 1)
+                End If
+                m_CorrectAnswer(UBound(m_CorrectAnswer)) = CorrectAns(n)
+                If IsNothing(m_WrittenAnswer) Then
+                    ReDim m_WrittenAnswer(0)
+                Else
+                    ReDim Preserve m_WrittenAnswer(UBound(m_WrittenAnswer) + 1)
+                End If
+                m_WrittenAnswer(UBound(m_WrittenAnswer)) = False
 
                 p = p + 1
                 strTempY = Mid(ReadFile, p, 1)
@@ -819,10 +833,10 @@ EndOfAll99:
             strTempY = ""
             p = p + 2
             strTempY = Mid(ReadFile, p, 1)
-            ' Without a '#' size section, every image from 1 to n-1 gets 1215 for both width and
+            ' Without a '#' size section, every image from 0 to n-1 gets 1215 for both width and
             ' height; n is the count left by the tips scan.
             If strTempY <> "#" Then
-                For Bad = 1 To n - 1
+                For Bad = 0 To n - 1
                     ImgH(Bad) = 1215
                     ImgW(Bad) = 1215
                 Next
