@@ -29,7 +29,7 @@ Partial Public Class clsMCQuiz
         Dim BaseSecurity As String = ""
         Dim SpecialText As String = ""
 
-        If CBool(MCQuizObj.AllowedTries > 0 & SaveOption = 3 & MCQuizObj.BrowserWindow) = 2 Then
+        If MCQuizObj.AllowedTries > 0 And SaveOption = 3 And MCQuizObj.BrowserWindow = BrowserWindowSize.Fullscreen Then
             MCQuizObj.BrowserWindow = BrowserWindowSize.MaximisedNoToolbar
         End If
 
@@ -148,7 +148,7 @@ lblSkipDefault:
         For C = 1 To Len(StIn)
 
             SndTwo = Mid(StIn, C, 2)
-            If StrComp(Mid(StIn, C, 2), "&#") = 0 Then
+            If StrComp(Mid(StIn, C, 2), "&#") = 0 And InStr(C + 2, StIn, ";") <> 0 Then
 
                 B = InStr(C + 2, StIn, ";")
 
