@@ -52,7 +52,7 @@ Partial Public Class clsMCQuiz
         ' This matches a media extension followed by another dot, such as ".mp3." in
         ' "song.mp3.gif". The first match in this order wins, and "ok" means no media type was
         ' found.
-        If InStr(PicID, ".swf.") <> 0 Then
+        If InStr(LCase(PicID), ".swf.") <> 0 Then
             Return ".swf"
         ElseIf InStr(LCase(PicID), ".mov.") <> 0 Then
             Return ".mov"
@@ -384,9 +384,9 @@ Partial Public Class clsMCQuiz
             System.Threading.Thread.Sleep(100)
 
 
-            ' Only messages containing "permissiondenied" get the explanatory text; every other
+            ' Only messages containing "permission denied" get the explanatory text; every other
             ' error shows its raw message.
-            If InStr(LCase(ex.Message), "permissiondenied") <> 0 Then
+            If InStr(LCase(ex.Message), "permission denied") <> 0 Then
                 MsgBox("The folder you have chosen or one of its sub-folders is either write protected or you do not have the necessary user priveleges to use it as a quiz export location." & vbCrLf & "Please check or select an alternatice destination for your quiz.", MsgBoxStyle.Information, "Multiple Choice Quiz Maker")
             Else
                 MsgBox(ex.Message)
