@@ -141,6 +141,10 @@ Partial Public Class clsMCQuiz
         Dim obj() As structAnswer
 
         'Do some basic error checking/
+        If Answers Is Nothing Then
+            Add = False
+            Exit Function
+        End If
         If IsNothing(m_Question) Then
             ' m_Question, m_Answers, m_CorrectAnswer, m_WrittenAnswer and m_Critical are parallel
             ' arrays, where index i in each belongs to question i. Every Add grows all five by one
@@ -190,7 +194,10 @@ Partial Public Class clsMCQuiz
             ReDim Preserve m_Critical(UBound(m_Critical) + 1)
         End If
         If ImageProperty.Path IsNot Nothing Then
-            Console.WriteLine(ImageProperty.Path)
+            If IsNothing(m_Images) OrElse UBound(m_Images) < UBound(m_Question) Then
+                ReDim Preserve m_Images(UBound(m_Question))
+            End If
+            m_Images(UBound(m_Question)) = ImageProperty
         End If
         ' This line is reached only when every step above ran without error.
         Add = True
@@ -361,8 +368,8 @@ Err_Handler:
         Set(ByVal Value As structPicture)
             ' This grows the array by at most one slot. When m_Images is Nothing only index 0 can
             ' be set, and with two images (0 to 1) index 2 extends it to three while index 3
-            ' raises an out-of-range error. Add does not grow m_Images, so its length can be
-            ' shorter than the question count.
+            ' raises an out-of-range error. Add grows m_Images only for a question with an image,
+            ' so its length can be shorter than the question count.
             If IsNothing(m_Images) Then
                 ReDim m_Images(0)
             ElseIf QuestionIndex > m_Images.Length - 1 Then
