@@ -49,7 +49,7 @@ Public Class frmMainSWF
         ComDiswf.FileName = ""
         ComDiswf.Filter = "Shockwave Flash File (*.swf)|*.swf"
 
-        ComDiswf.ShowDialog()
+        If ComDiswf.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SWFFilename = Namefile
         SWFFilename = ComDiswf.FileName
         Namefile = SWFFilename
@@ -103,7 +103,10 @@ Err_Handler1:
         ' The movie is stopped first so the snapshot shows a still frame.
         SWF1.Stop()
 
-        ScreenToPicture("temp.bmp")
+        If ScreenToPicture("temp.bmp") <> "temp.bmp" Then
+            Progress.Visible = False
+            Exit Function
+        End If
 
         If MEDFileName = Nothing Then
             Exit Function
@@ -256,6 +259,7 @@ Err_Handler1:
             Dim Pic As New Bitmap(Me.Bounds.Width, Me.Bounds.Height)
             MyGraphizc = Graphics.FromImage(Pic)
             MyGraphizc.CopyFromScreen(New Point(0, 0), New Point(0, 0), CaptureSize)
+            MyGraphizc.Dispose()
             Pic.Save(UserProjectsFolder & "/Resources/Images/temp.bmp")
             ' Include reads this image back as the JPEG preview, so the capture must run before
             ' the preview is saved.
