@@ -1015,7 +1015,7 @@ try_again:
         Catch
             'Attempt to create the installation folder in the CommonAllUsersAppDataDirectory area
             Try
-                If My.Computer.FileSystem.DirectoryExists(UserProjectsFolder) Then
+                If My.Computer.FileSystem.DirectoryExists(CommonApplicationFolder & "\MCExam\List") Then
                     GoTo all_done
                 End If
                 My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\MCExam")
@@ -1032,7 +1032,7 @@ try_again:
 
         ' QResource.xml
         Try
-            myStream = My.Resources.QResourceen : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.QResourceen : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\language\en\QResource.xml", FileMode.Create)
             With fs2
@@ -1045,7 +1045,7 @@ try_again:
 
         'Transfer the Resource.xml file
         Try
-            myStream = My.Resources.Resourceen : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.Resourceen : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\language\en\Resource.xml", FileMode.Create)
             With fs2
@@ -1058,7 +1058,7 @@ try_again:
 
         ' CorrectAnswer.mc
         Try
-            myStream = My.Resources.CorrectAnswer : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.CorrectAnswer : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\List\CorrectAnswer.mc", FileMode.Create)
             With fs2
@@ -1071,7 +1071,7 @@ try_again:
 
         ' QuizTypeNames1.mc
         Try
-            myStream = My.Resources.QuizTypeNames1 : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.QuizTypeNames1 : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             ' The resource QuizTypeNames1 is stored under the file name QuizTypeNames.mc.
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\List\QuizTypeNames.mc", FileMode.Create)
@@ -1085,7 +1085,7 @@ try_again:
 
         ' Reserve2.mc
         Try
-            myStream = My.Resources.Reserve2 : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.Reserve2 : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\List\Reserve2.mc", FileMode.Create)
             With fs2
@@ -1466,7 +1466,7 @@ all_done:
         results = Replace(results, "*", "")
         results = Replace(results, "?", "")
         results = Replace(results, "<", "")
-        results = Replace(results, "\", "")
+        results = Replace(results, """", "")
         results = Replace(results, ">", "")
         results = Replace(results, "|", "")
 
@@ -1529,7 +1529,7 @@ all_done:
         Catch
             'Attempt to create the installation folder in the CommonAllUsersAppDataDirectory area
             Try
-                If My.Computer.FileSystem.DirectoryExists(UserProjectsFolder) Then
+                If My.Computer.FileSystem.DirectoryExists(CommonApplicationFolder & "\MCExam\List") Then
                     GoTo all_done
                 End If
                 My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\MCExam")
@@ -1546,7 +1546,7 @@ all_done:
 
         ' QResource.xml
         Try
-            myStream = My.Resources.QResourceen : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.QResourceen : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             Dim fs2 As FileStream
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\language\en\QResource.xml", FileMode.Create)
@@ -1559,7 +1559,7 @@ all_done:
         End Try
         'Transfer the Resource.xml file
         Try
-            myStream = My.Resources.Resourceen : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.Resourceen : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             Dim fs2 As FileStream
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\language\en\Resource.xml", FileMode.Create)
@@ -1573,7 +1573,7 @@ all_done:
 
         ' CorrectAnswer.mc
         Try
-            myStream = My.Resources.CorrectAnswer : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.CorrectAnswer : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             Dim fs2 As FileStream
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\List\CorrectAnswer.mc", FileMode.Create)
@@ -1587,7 +1587,7 @@ all_done:
 
         ' QuizTypeNames1.mc
         Try
-            myStream = My.Resources.QuizTypeNames1 : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.QuizTypeNames1 : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             Dim fs2 As FileStream
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\List\QuizTypeNames.mc", FileMode.Create)
@@ -1601,7 +1601,7 @@ all_done:
 
         ' Reserve2.mc
         Try
-            myStream = My.Resources.Reserve2 : bite = New Byte(myStream.Length) {}
+            myStream = My.Resources.Reserve2 : bite = New Byte(myStream.Length - 1) {}
             myStream.Read(bite, 0, CInt(Int(myStream.Length)))
             Dim fs2 As FileStream
             fs2 = New FileStream(CommonApplicationFolder & "\MCExam\List\Reserve2.mc", FileMode.Create)

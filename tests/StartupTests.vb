@@ -7,6 +7,8 @@ Public Class StartupTests
             Assert.True(File.Exists(Path.Combine(folder, f)) OrElse Directory.Exists(Path.Combine(folder, f)), f)
         Next
         Assert.True(File.Exists(CommonApplicationFolder & "/MCExam/language/en/QResource.xml"))
+        ' The language files are written byte for byte, with nothing after the resource's end.
+        System.Xml.Linq.XDocument.Load(CommonApplicationFolder & "/MCExam/language/en/Resource.xml")
     End Sub
 End Class
 
