@@ -466,7 +466,7 @@ Partial Public Class clsMCQuiz
             End If
             Return True
         Catch ex As Exception
-            If InStr(LCase(ex.Message), LCase("permissiondenied")) Then
+            If InStr(LCase(ex.Message), LCase("permission denied")) Then
                 MsgBox("The folder you have chosen or one of its sub-folders is either write protected or you do not have the necessary user priveleges to use it as a quiz export location." & vbCrLf & "Please check or select an alternatice destination for your quiz.", MsgBoxStyle.Information, "Multiple Choice Quiz Maker")
             Else
                 MsgBox(ex.Message)
@@ -574,7 +574,7 @@ Partial Public Class clsMCQuiz
             End If
             Return True
         Catch ex As Exception
-            If InStr(LCase(ex.Message), LCase("permissiondenied")) Then
+            If InStr(LCase(ex.Message), LCase("permission denied")) Then
                 MsgBox("The folder you have chosen or one of its sub-folders is either write protected or you do not have the necessary user priveleges to use it as a quiz export location." & vbCrLf & "Please check or select an alternatice destination for your quiz.", MsgBoxStyle.Information, "Multiple Choice Quiz Maker")
             Else
                 MsgBox(ex.Message)

@@ -593,7 +593,7 @@ NoPage:
     End Sub
 
     Private Sub ExportError(ByVal ex As Exception)
-        If InStr(LCase(ex.Message), "permissiondenied") <> 0 Then
+        If InStr(LCase(ex.Message), "permission denied") <> 0 Then
             MsgBox("The folder you have chosen or one of its sub-folders is either write protected or you do not have the necessary user priveleges to use it as a quiz export location." & vbCrLf & "Please check or select an alternatice destination for your quiz.", MsgBoxStyle.Information, "Multiple Choice Quiz Maker")
         Else
             MsgBox(ex.Message)
