@@ -187,8 +187,8 @@ Public Class Import2
             If DataGridView1.Rows(m_SelectedRow).Cells(0).Value <> "" Then
                 Dim result
                 result = MsgBox("Overwrite?", MsgBoxStyle.YesNo)
-                ' 7 is MsgBoxResult.No, so the existing question is kept.
-                If result = 7 Then Exit Sub
+                ' No keeps the existing question.
+                If result = MsgBoxResult.No Then Exit Sub
             End If
             DataGridView1.Rows(m_SelectedRow).Cells(0).Value = ImportText
             DataGridView1.Refresh()

@@ -235,8 +235,8 @@ Public Class ImportWizard2
                     End Try
                     mysf.FileName = ImportedFileName
                     myResult = mysf.ShowDialog()
-                    ' 2 is DialogResult.Cancel, which ends the save prompt without saving.
-                    If myResult = 2 Then Exit Do
+                    ' Cancel ends the save prompt without saving.
+                    If myResult = DialogResult.Cancel Then Exit Do
                     If Path.GetExtension(mysf.FileName).ToLower = ".rtf" Then
                         QuizTextBox.SaveFile(mysf.FileName)
                         Exit Do

@@ -189,10 +189,10 @@ Module MHTMLSupport
 
         If fso.FileExists(strOutPutPath) Then
             FileClose(33)
-            ' Mode 2 is OpenMode.Output, which truncates. The scratch file text.txt sits beside
+            ' OpenMode.Output truncates. The scratch file text.txt sits beside
             ' the output and is overwritten, then deleted once the output is written. Both
             ' branches do the same.
-            FileOpen(33, fso.GetParentFolderName(strOutPutPath) & "\text.txt", 2)
+            FileOpen(33, fso.GetParentFolderName(strOutPutPath) & "\text.txt", OpenMode.Output)
             PrintLine(33, sBoundarySep)
             FileClose(33)
 
@@ -215,7 +215,7 @@ Module MHTMLSupport
 
         Else
             FileClose(33)
-            FileOpen(33, fso.GetParentFolderName(strOutPutPath) & "\text.txt", 2)
+            FileOpen(33, fso.GetParentFolderName(strOutPutPath) & "\text.txt", OpenMode.Output)
             PrintLine(33, sBoundarySep)
             FileClose(33)
 

@@ -187,9 +187,9 @@ Partial Public Class MultipleChoiceQuizMaker
             Temp & vbCrLf & _
             vbCrLf & "This could cause a malfunction. It is strongly recommended that you either include the file or remove the reference to it in your quiz." & _
             vbCrLf & "Continue nevertheless?", MsgBoxStyle.YesNo, "MC Exam Maker")
-            ' A value of 7 is MsgBoxResult.No, meaning the author declined to continue with a
+            ' No means the author declined to continue with a
             ' missing file.
-            If Selection = 7 Then
+            If Selection = MsgBoxResult.No Then
                 ReleaseMe = False
                 GoTo RestoreSettings
             End If
