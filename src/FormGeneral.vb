@@ -15,7 +15,7 @@ Partial Public Class FormGeneral
     ''' Turns the text of a RichTextBox into the simple HTML the classic quiz page shows: &amp;,
     ''' &lt; and &gt; are escaped and every line break becomes a "br" tag, so an empty line
     ''' separates paragraphs. There is no raw line break in the result, because it is written
-    ''' into a JavaScript string (clsMCQuiz.14.vb).
+    ''' into a JavaScript string (clsMCQuiz.DataGatherTwo.vb).
     ''' </summary>
     Public Function ConvertToHTML(ByVal Box As RichTextBox) As String
         ' Line breaks at the very end are left out, so repeated editing does not add more.
@@ -41,7 +41,7 @@ Partial Public Class FormGeneral
         If Trim(Box.Text) = "" Then
             Instructions = ""
         Else
-            ' The text goes into a double-quoted JavaScript string, as in clsMCQuiz.14.vb.
+            ' The text goes into a double-quoted JavaScript string, as in clsMCQuiz.DataGatherTwo.vb.
             Instructions = Replace(ConvertToHTML(Box), Chr(34), "'")
         End If
         My.Settings.InstructionsHTML = Instructions

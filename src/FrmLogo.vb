@@ -7,7 +7,7 @@ Partial Public Class FrmLogo
     Private ReadOnly CaptionSettings() As String = {"dataName", "dataCompany", "dataDepartment", "dataJobTitle", "dataEmail", "dataAddress", "dataAge"}
 
     ' CheckBox2, CheckBox3, Button2 and Label9 are hidden by the only caller
-    ' (MultipleChoiceQuizMaker.14.vb); nothing in the code shows another use for them.
+    ' (MultipleChoiceQuizMaker.ViewAndFontMenus.vb); nothing in the code shows another use for them.
 
     Private Function Radios() As RadioButton()
         Return New RadioButton() {RadioButton1, RadioButton2, RadioButton3, RadioButton4, RadioButton5, RadioButton6, _
