@@ -35,11 +35,11 @@ Partial Public Class clsMCQuiz
         Dim story As String
         Dim fs As Scripting.FileSystemObject
 
-        story = bingo
+        story = ExportPath
         fs = New Scripting.FileSystemObject
         Dim OutputFile As String = fs.GetBaseName(story)
         Dim Folder As String = fs.GetParentFolderName(story)
-        ' For example, bingo "C:\Quiz\maths.exe" gives "C:\Quiz\maths.html".
+        ' For example, ExportPath "C:\Quiz\maths.exe" gives "C:\Quiz\maths.html".
         FName = String.Concat(Folder, "\", OutputFile, ".html")
 
         ' Clean up the User Temp Directory
@@ -467,12 +467,12 @@ Partial Public Class clsMCQuiz
 
     ''' <summary>
     ''' Runs on the worker thread for SaveAsEBookCollection: packs the e-book collection, the files
-    ''' in UserProjectsFolder\Resources\MyEBook, into the e-book bingo names.
+    ''' in UserProjectsFolder\Resources\MyEBook, into the e-book ExportPath names.
     ''' </summary>
     Private Sub EBookCollectionWorker_DoWork(ByVal sender As Object, ByVal e As ComponentModel.DoWorkEventArgs) Handles EBookCollectionWorker.DoWork
         Dim fs As New Scripting.FileSystemObject
         Dim Ebook As New TACEBook
-        Ebook.Create(UserProjectsFolder & "\Resources\MyEBook", fs.GetParentFolderName(bingo), fs.GetFileName(bingo), Application.StartupPath, Path.GetTempPath, True)
+        Ebook.Create(UserProjectsFolder & "\Resources\MyEBook", fs.GetParentFolderName(ExportPath), fs.GetFileName(ExportPath), Application.StartupPath, Path.GetTempPath, True)
         If Ebook.EBookError.CreationStatus = False Then BackGroundWorkerSuccess = False
     End Sub
 

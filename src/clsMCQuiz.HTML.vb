@@ -536,8 +536,8 @@ NoPage:
     ''' </summary>
     Private Sub htmlWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles htmlWorker.DoWork
         Dim fso As New Scripting.FileSystemObject
-        Dim BaseName As String = fso.GetBaseName(bingo)
-        Dim Folder As String = fso.GetParentFolderName(bingo)
+        Dim BaseName As String = fso.GetBaseName(ExportPath)
+        Dim Folder As String = fso.GetParentFolderName(ExportPath)
         Try
             RemoveWriteProtection()
             MakePage()
@@ -565,8 +565,8 @@ NoPage:
     ''' </summary>
     Private Sub phpWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles phpWorker.DoWork
         Dim fso As New Scripting.FileSystemObject
-        Dim BaseName As String = fso.GetBaseName(bingo)
-        Dim Folder As String = fso.GetParentFolderName(bingo)
+        Dim BaseName As String = fso.GetBaseName(ExportPath)
+        Dim Folder As String = fso.GetParentFolderName(ExportPath)
         Dim MS As Integer = SaveOption
         Try
             RemoveWriteProtection()

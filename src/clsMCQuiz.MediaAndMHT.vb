@@ -161,7 +161,7 @@ Partial Public Class clsMCQuiz
         Dim Media As String
         Dim Path As String
 
-        Path = bingo
+        Path = ExportPath
         sBaseName = FileConnection.GetBaseName(Path)
         Parent = FileConnection.GetParentFolderName(Path)
         MHTFileName = Parent & "\" & sBaseName & ".html"

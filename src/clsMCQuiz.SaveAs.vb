@@ -18,9 +18,9 @@ Partial Public Class clsMCQuiz
         FilePathDest = TempFileDirectory & "\" & TempFileName & ".php"
         Dim temppath As String = UserProjectsFolder
         TEmpHTMLFile = temppath & "\temp.html"
-        ' bingo carries the export path for the worker, alongside the argument passed to
+        ' ExportPath carries the path for the worker, alongside the argument passed to
         ' RunWorkerAsync.
-        bingo = FilePath
+        ExportPath = FilePath
         splash = New frmSplashGeneral
         splash.Show()
         phpWorker = New ComponentModel.BackgroundWorker()
@@ -75,7 +75,7 @@ Partial Public Class clsMCQuiz
         Dim TempFileDirectory As String = oFSO.GetParentFolderName(FilePath)
 
         TEmpHTMLFile = TempFileDirectory & "\" & TempFileName & ".html"
-        bingo = FilePath
+        ExportPath = FilePath
         BackGroundWorkerSuccess = True
 
         splash = New frmSplashGeneral
@@ -89,7 +89,7 @@ Partial Public Class clsMCQuiz
 
         EBookWorker = New ComponentModel.BackgroundWorker()
         WhichBackgroundWorker = 2
-        bingo = FilePath
+        ExportPath = FilePath
 
         EBookWorker = New ComponentModel.BackgroundWorker()
         EBookWorker.WorkerReportsProgress = True
@@ -177,7 +177,7 @@ Partial Public Class clsMCQuiz
     ''' FilePath on EBookCollectionWorker. True when the e-book was written.
     ''' </summary>
     Public Function SaveAsEBookCollection(ByVal FilePath As String) As Boolean Implements mdlIQuiz.IQuiz.SaveAsEBookCollection
-        bingo = FilePath
+        ExportPath = FilePath
         BackGroundWorkerSuccess = True
         EBookCollectionWorker = New ComponentModel.BackgroundWorker()
         WhichBackgroundWorker = 2
@@ -485,7 +485,7 @@ Partial Public Class clsMCQuiz
         FilePathDest = TempFileDirectory & "\" & TempFileName & ".html"
         Dim temppath As String = UserProjectsFolder
         TEmpHTMLFile = temppath & "\temp.html"
-        bingo = FilePath
+        ExportPath = FilePath
 
         splash = New frmSplashGeneral
         splash.Show()
@@ -535,7 +535,7 @@ Partial Public Class clsMCQuiz
         mhtWorker = New ComponentModel.BackgroundWorker()
         BackGroundWorkerSuccess = True
         WhichBackgroundWorker = 4
-        bingo = FilePath
+        ExportPath = FilePath
         splash = New frmSplashGeneral
         splash.Show()
         mhtWorker.WorkerReportsProgress = True

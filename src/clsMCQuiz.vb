@@ -2,8 +2,8 @@
 Partial Public Class clsMCQuiz
     Implements mdlIQuiz.IMCQuiz
 
-    'public variable which holds the bingo value.
-    Public bingo As String
+    'public variable which holds the export path.
+    Public ExportPath As String
     Dim totalFiles As Integer
     Dim Cancel As Boolean
     Dim FilesCopied As Integer
