@@ -338,7 +338,6 @@ Public Class BaseForm
 
                     SaveOption = 0
                     TempHTMLFile = CurrentQuizObject.SavedFileToLocation
-                    Dim yy = HTMLEditor
                     ' Without a default browser found at load time, m_DefaultBrowser is Nothing
                     ' here and the page is opened through the shell instead. This path has no Try.
                     If m_DefaultBrowser Is Nothing Then

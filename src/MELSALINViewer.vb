@@ -188,15 +188,15 @@ Public Class MELSALINViewer
         Me.SelectedThumbnail = Me.Label1.Text
         System.Windows.Forms.Application.DoEvents()
         Dim size As Integer
-        Dim devil() As Byte
+        Dim FileBytes() As Byte
         Dim info As System.IO.FileInfo
         info = My.Computer.FileSystem.GetFileInfo(Me.Label1.Text)
         size = info.Length
         size = size \ 1024
         If size = 0 Then size = 1
 
-        ReDim devil(fs.Length)
-        fs.Read(devil, 0, CInt(fs.Length))
+        ReDim FileBytes(fs.Length)
+        fs.Read(FileBytes, 0, CInt(fs.Length))
         fs.Close()
 
         ' A load failure is only reported here, and GetImage still runs afterwards.
@@ -363,15 +363,15 @@ Public Class MELSALINViewer
     Private Sub FromFile(ByVal filename As String)
         Dim fs As New System.IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read)
         Dim size As Integer
-        Dim devil() As Byte
+        Dim FileBytes() As Byte
         Dim info As System.IO.FileInfo
         info = My.Computer.FileSystem.GetFileInfo(filename)
         size = info.Length
         size = size \ 1024
         If size = 0 Then size = 1
 
-        ReDim devil(fs.Length)
-        fs.Read(devil, 0, CInt(fs.Length))
+        ReDim FileBytes(fs.Length)
+        fs.Read(FileBytes, 0, CInt(fs.Length))
         fs.Close()
 
         Try

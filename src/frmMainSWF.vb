@@ -254,12 +254,12 @@ Err_Handler1:
             Me.Left = 0
 
             Dim CaptureSize As Size
-            Dim MyGraphizc As Graphics
+            Dim MyGraphics As Graphics
             CaptureSize = New Size(Me.Bounds.Width, Me.Bounds.Height)
             Dim Pic As New Bitmap(Me.Bounds.Width, Me.Bounds.Height)
-            MyGraphizc = Graphics.FromImage(Pic)
-            MyGraphizc.CopyFromScreen(New Point(0, 0), New Point(0, 0), CaptureSize)
-            MyGraphizc.Dispose()
+            MyGraphics = Graphics.FromImage(Pic)
+            MyGraphics.CopyFromScreen(New Point(0, 0), New Point(0, 0), CaptureSize)
+            MyGraphics.Dispose()
             Pic.Save(UserProjectsFolder & "/Resources/Images/temp.bmp")
             ' Include reads this image back as the JPEG preview, so the capture must run before
             ' the preview is saved.
