@@ -136,18 +136,7 @@ Public Class MoveQuestions
                 ' When a row is still in its original place, the live arrays already hold the same
                 ' values as the snapshot, so nothing needs writing.
                 If SelectedIndex <> NewCount Then
-                    MCQuizObj.m_Question(NewCount) = XQuestion(SelectedIndex)
-                    MCQuizObj.m_Answers(NewCount) = XAnswers(SelectedIndex)
-                    MCQuizObj.m_CorrectAnswer(NewCount) = XCorrectAnswer(SelectedIndex)
-                    MCQuizObj.m_WrittenAnswer(NewCount) = XWrittenAnswer(SelectedIndex)
-                    MCQuizObj.m_Hints(NewCount) = XHints(SelectedIndex)
-                    MCQuizObj.m_Images(NewCount) = XImages(SelectedIndex)
-                    QuestionExplanation(NewCount) = XQuestionExplanation(SelectedIndex)
-                    MCQuizObj.m_Critical(NewCount) = XCritical(SelectedIndex)
-                    MultiAnswers(NewCount) = XMultiAnswers(SelectedIndex)
-                    For J As Integer = 0 To 7
-                        AnsTips(J, NewCount) = XAnsTips(J, SelectedIndex)
-                    Next
+                    PutRow(NewCount, SelectedIndex)
                 End If
                 NewCount = NewCount + 1
             Next
@@ -157,18 +146,7 @@ Public Class MoveQuestions
                 "The error description is:" & vbCrLf & ex.Message, vbOKOnly, "Error importing questions")
             ' Put back the rows already written so the quiz keeps its original order and length.
             For K As Integer = 0 To NewCount
-                MCQuizObj.m_Question(K) = XQuestion(K)
-                MCQuizObj.m_Answers(K) = XAnswers(K)
-                MCQuizObj.m_CorrectAnswer(K) = XCorrectAnswer(K)
-                MCQuizObj.m_WrittenAnswer(K) = XWrittenAnswer(K)
-                MCQuizObj.m_Hints(K) = XHints(K)
-                MCQuizObj.m_Images(K) = XImages(K)
-                QuestionExplanation(K) = XQuestionExplanation(K)
-                MCQuizObj.m_Critical(K) = XCritical(K)
-                MultiAnswers(K) = XMultiAnswers(K)
-                For J As Integer = 0 To 7
-                    AnsTips(J, K) = XAnsTips(J, K)
-                Next
+                PutRow(K, K)
             Next
             Exit Sub
         End Try
@@ -213,6 +191,24 @@ Public Class MoveQuestions
 
         Me.Close()
 
+    End Sub
+
+    ''' <summary>
+    ''' Writes the snapshot of question Original into row Row of the live quiz arrays.
+    ''' </summary>
+    Private Sub PutRow(ByVal Row As Integer, ByVal Original As Integer)
+        MCQuizObj.m_Question(Row) = XQuestion(Original)
+        MCQuizObj.m_Answers(Row) = XAnswers(Original)
+        MCQuizObj.m_CorrectAnswer(Row) = XCorrectAnswer(Original)
+        MCQuizObj.m_WrittenAnswer(Row) = XWrittenAnswer(Original)
+        MCQuizObj.m_Hints(Row) = XHints(Original)
+        MCQuizObj.m_Images(Row) = XImages(Original)
+        QuestionExplanation(Row) = XQuestionExplanation(Original)
+        MCQuizObj.m_Critical(Row) = XCritical(Original)
+        MultiAnswers(Row) = XMultiAnswers(Original)
+        For J As Integer = 0 To 7
+            AnsTips(J, Row) = XAnsTips(J, Original)
+        Next
     End Sub
 
     Private Sub btnLoadTextfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
