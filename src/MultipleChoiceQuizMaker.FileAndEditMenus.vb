@@ -578,17 +578,9 @@ gonow:
         If Me.ActiveControl.Name = "txtQuizTitle" Then txtQuizTitle.Paste()
         If Me.ActiveControl.Name = "txtQuestion" Then txtQuestion.Paste()
 
-        ' Answer boxes 1 to 7 are matched here, and any later boxes in the loop below.
-        If Me.ActiveControl.Name = "txtAnswer_1" Then m_Textfields(0).Paste()
-        If Me.ActiveControl.Name = "txtAnswer_2" Then m_Textfields(1).Paste()
-        If Me.ActiveControl.Name = "txtAnswer_3" Then m_Textfields(2).Paste()
-        If Me.ActiveControl.Name = "txtAnswer_4" Then m_Textfields(3).Paste()
-        If Me.ActiveControl.Name = "txtAnswer_5" Then m_Textfields(4).Paste()
-        If Me.ActiveControl.Name = "txtAnswer_6" Then m_Textfields(5).Paste()
-        If Me.ActiveControl.Name = "txtAnswer_7" Then m_Textfields(6).Paste()
-
+        ' Answer boxes are named txtAnswer_1 upward, one ahead of their m_Textfields index.
         Dim lp As Integer
-        For lp = 7 To m_Textfields.Length - 1
+        For lp = 0 To m_Textfields.Length - 1
             If Me.ActiveControl.Name = "txtAnswer_" & lp + 1 Then m_Textfields(lp).Paste()
         Next
 
