@@ -459,14 +459,12 @@ ContinueCheck:
                                     ' italic.
                                     html.Append("</Question>")
                                     StartOfAnswer = True
+                                    ' No answer of this question is open yet, so the six-answer
+                                    ' limit cannot be reached here.
                                     If currentStyle = FontStyle.Italic And Not (charater = " ") Then
-                                        If italiccount <= 6 Then
-                                            AnswerOpen = 1
-                                            html.Append("<Answer" & Trim(Str(questioncount)) & ">")
-                                            italiccount = italiccount + 1
-                                        Else
-                                            GoTo NextChar
-                                        End If
+                                        AnswerOpen = 1
+                                        html.Append("<Answer" & Trim(Str(questioncount)) & ">")
+                                        italiccount = italiccount + 1
                                     End If
                                 End If
                             ElseIf (i = 0) And AnswerOpen = 0 And (currentStyle = FontStyle.Italic Or currentStyle = FontStyle.Bold + Italic Or currentStyle = FontStyle.Italic + Underline Or currentStyle = FontStyle.Bold + Italic + Underline) Then
