@@ -14,7 +14,7 @@ Partial Public Class clsMCQuiz
 
     ''' <summary>
     ''' Writes the whole open quiz as indented XML. Returns True on success, or False after CatchIt
-    ''' on any exception. The modified flag is cleared before any writing starts.
+    ''' on any exception. The modified flag is cleared once the file is written.
     ''' </summary>
     Public Function EmergencySave() As Boolean
         Dim ErrorWhere As Integer
@@ -30,7 +30,7 @@ Partial Public Class clsMCQuiz
         Dim AnswersD() As structAnswer
         Dim TempFileName As String
         Dim PictureWriteString As String
-        m_QuizModifed = False
+        Dim Writer As XmlTextWriter = Nothing
 
         'save processeing starts here nd really begins on the next line
         Try 'main emergency save each line is critical because an error stops the entire process
@@ -94,7 +94,7 @@ Partial Public Class clsMCQuiz
 
             ' Encoding.Unicode writes UTF-16 with a byte order mark, replacing any earlier temp
             ' file. A reader must accept UTF-16.
-            Dim Writer As New XmlTextWriter(TempFileName, System.Text.Encoding.Unicode)
+            Writer = New XmlTextWriter(TempFileName, System.Text.Encoding.Unicode)
             Writer.Formatting = Formatting.Indented
             Writer.WriteStartDocument()
             Writer.WriteComment(m_XMLQuizComment & m_TemplateVersion)
@@ -248,8 +248,11 @@ Partial Public Class clsMCQuiz
             Writer.WriteEndElement()
             ' XmlTextWriter.Close closes the root element that is still open and flushes the file.
             Writer.Close()
+            m_QuizModifed = False
             EmergencySave = True
         Catch ex As Exception
+            ' The half-written temp file is released, so the next save can replace it.
+            If Writer IsNot Nothing Then Writer.Close()
             CatchIt(ex)
             EmergencySave = False
         End Try

@@ -33,9 +33,7 @@ Partial Public Class clsMCQuiz
         Dim msg As String
         Dim starter As String
         Dim ReturnCaller As Boolean
-        ' This is cleared before any check, so it is already False when the method returns early
-        ' or fails.
-        m_QuizModifed = False
+        Dim writer As XmlTextWriter = Nothing
         Dim answer As Object
         Dim SubmitAddress As String
 
@@ -366,7 +364,7 @@ NewDoc:
 
 
                 ' must begin saving from the textwriter
-                Dim writer As XmlTextWriter = New XmlTextWriter(TempLocation, System.Text.Encoding.Unicode)
+                writer = New XmlTextWriter(TempLocation, System.Text.Encoding.Unicode)
 
                 ' add formatting so the XML is easy to read in notepad
                 writer.Formatting = Formatting.Indented
@@ -542,11 +540,16 @@ NewDoc:
                     fso.CopyFile(UserProjectsFolder + "\temp.MCQuiz", UserProjectsFolder + "\" + fname + ".MCQuiz", True)
 
                 End If
+                ' Only a written project file clears the flag; a cancel, a refused warning or an
+                ' error leaves the changes marked as unsaved.
+                m_QuizModifed = False
 
             End If
 
         Catch ex As Exception
-            ' Any error in the steps above returns False after CatchIt reports it.
+            ' Any error in the steps above returns False after CatchIt reports it. A half-written
+            ' temp file is released first.
+            If writer IsNot Nothing Then writer.Close()
             CatchIt(ex)
             Return False
         End Try

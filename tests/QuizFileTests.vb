@@ -36,7 +36,9 @@ Public Class QuizFileTests
         AnsTips(0, 0) = "Not the capital"
         QuestionExplanation(0) = "Since 987."
         quiz.CGILocation = "http://www.example.org/cgi-bin/mail.pl"
+        quiz.QuizModified = True
         Assert.True(quiz.Save())
+        Assert.False(quiz.QuizModified)
         Assert.True(File.Exists(UserProjectsFolder & "/Capitals.MCQuiz"))
 
         quiz = Reopen()
@@ -69,6 +71,22 @@ Public Class QuizFileTests
         MCQuizObj.SetQuizStatus(3, "question", {"x", "y", "", "", ""}, 1, False, Nothing, 0, 0, 1, "0", 0)
         Assert.True(MCQuizObj.EmergencySave())
         Assert.Equal({"One?", "Two?"}, Reopen().m_Question)
+    End Sub
+
+    <Fact>
+    Public Sub FailedSaveKeepsTheChangesMarkedAndReleasesTheFile()
+        Dim quiz As clsMCQuiz = NewQuiz("Planets")
+        ' A ninth answer has no answer-tip slot, so both writers stop part-way.
+        quiz.SetQuizStatus(1, "Largest planet?", {"Jupiter", "b", "c", "d", "e", "f", "g", "h", "i"}, 1, False, Nothing, 0, 0, 1, "0", 0)
+        quiz.QuizModified = True
+        AnswerNextMessageBox("OK")
+        Assert.False(quiz.Save())
+        Assert.True(quiz.QuizModified)
+        File.Open(UserProjectsFolder & "/temp.MCQuiz", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+        AnswerNextMessageBox("OK")
+        Assert.False(quiz.EmergencySave())
+        Assert.True(quiz.QuizModified)
+        File.Open(UserProjectsFolder & "/temp.MCQuiz", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
     End Sub
 
     <Fact>

@@ -14,4 +14,19 @@ Public Module TestSupport
         mustBeThereFiles()
         Return UserProjectsFolder
     End Function
+
+    ''' <summary>Presses the button named Answer in the next message box that opens.</summary>
+    Public Sub AnswerNextMessageBox(ByVal Answer As String)
+        Dim Clock As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Clock.Tick, Sub()
+                                   For Each Box As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                       If Box.GetType().Name.Contains("MessageBox") Then
+                                           Clock.Stop()
+                                           Box.Controls.OfType(Of System.Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = Answer).PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Clock.Start()
+    End Sub
 End Module
