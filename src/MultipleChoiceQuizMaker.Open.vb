@@ -127,6 +127,10 @@ Partial Public Class MultipleChoiceQuizMaker
                 End If
             End If
         End If
+        Else
+            ' A cancelled or failed open leaves the menus, the settings and the modified flag of
+            ' the quiz that is still loaded as they were.
+            Exit Sub
         End If
 
         If MCQuizObj.ShowCorrectAnswer Then

@@ -145,6 +145,21 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub OpenThatLoadsNothingKeepsTheQuizAndItsChangesMarked()
+        Dim Main As MultipleChoiceQuizMaker = ThreeQuestions()
+        Try
+            ' Yes to "Save your changes...?" returns from the open without loading a file.
+            MCQuizObj.m_QuizModifed = True
+            AnswerNextMessageBox("Yes")
+            Main.OpenQuizButton()
+            Assert.True(MCQuizObj.m_QuizModifed)
+            Assert.Equal(3, MCQuizObj.Count)
+        Finally
+            Main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GoToOpensTheQuestionPickedInTheList()
         Dim Main As MultipleChoiceQuizMaker = ThreeQuestions()
         Try
