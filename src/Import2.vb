@@ -373,6 +373,9 @@ add:        DataGridView1.Rows(m_SelectedRow).Cells(column).Value = ImportText
             Me.Close()
             Exit Sub
         End If
+        ' ReDim Preserve below gives each array a new copy, so these keep the quiz as it was before
+        ' the import and are put back if a row fails.
+        Dim Before() As Object = {MCQuizObj.m_Question, MCQuizObj.m_Answers, MCQuizObj.m_CorrectAnswer, MCQuizObj.m_Critical, MCQuizObj.m_WrittenAnswer, MCQuizObj.m_Hints, MCQuizObj.m_Images, QuestionExplanation, AnsTips, MultiAnswers}
         Try
             'add to MCQuizObj
             For Each eventrow In DataGridView1.Rows
@@ -524,8 +527,11 @@ add:        DataGridView1.Rows(m_SelectedRow).Cells(column).Value = ImportText
             ' This raises FormClosed, which closes the parent form too.
             Me.Close()
         Catch ex As Exception
-            ' Rows handled before the error stay appended to the quiz and the form stays open.
-            ' Pressing the button again appends those rows a second time.
+            ' No row is kept and the form stays open, so pressing the button again imports each
+            ' row once.
+            MCQuizObj.m_Question = Before(0) : MCQuizObj.m_Answers = Before(1) : MCQuizObj.m_CorrectAnswer = Before(2) : MCQuizObj.m_Critical = Before(3)
+            MCQuizObj.m_WrittenAnswer = Before(4) : MCQuizObj.m_Hints = Before(5) : MCQuizObj.m_Images = Before(6)
+            QuestionExplanation = Before(7) : AnsTips = Before(8) : MultiAnswers = Before(9) : MCQuizObj.m_AnswerObj = Nothing
             MsgBox("Unable to import." + vbCrLf + _
                                 "Please check the entries and try again." + vbCrLf + vbCrLf + _
                                 "The error message is as follows:" & vbCrLf & ex.Message, _

@@ -386,8 +386,6 @@ Public Class ImportWizard
         Dim strValue As String = ""
         Dim strColor As String
 
-        QuizTextBox.Text = QuizTextBox.Rtf
-
         If Box.Text.Length = 0 Then
             Return Nothing ' added to prevent false identification of bold font in some case - 24 Feb, 2011
         End If
@@ -407,24 +405,24 @@ Public Class ImportWizard
         nSize = CShort(Box.SelectionFont.Size)
 
         ' A bold first character opens with <Question> and an italic one with <Answer>. Both can
-        ' apply.
+        ' apply, and EndSelect closes them at the end.
         If SelBold = True Then
             strValue = strValue + "<Question>"
             EndSelect = "</Question>"
         End If
         If SelItalic = True Then
             strValue = strValue + "<Answer>"
-            EndSelect = "</Answer>"
+            EndSelect = "</Answer>" + EndSelect
         End If
 
         strValue = strValue + Box.Text.Substring(0, 1)
 
         For intIndex = 2 To Box.Text.Length
+            Box.Select(intIndex - 1, 1)
 
             If Box.SelectedText = vbLf Or Box.SelectedText = vbCr Then
                 strValue = strValue + " "
             Else
-                SelBold = Box.SelectionFont.Bold
                 If Box.SelectionFont.Bold <> SelBold Then
                     If Box.SelectionFont.Bold = False Then
                         strValue = strValue + "</b>"
@@ -455,7 +453,7 @@ Public Class ImportWizard
         If SelItalic = True Then
             strValue = strValue + ""
         End If
-        strValue = strValue + "</span></html>"
+        strValue = strValue + EndSelect
         ' Leaves the whole text selected.
         Box.Select(CInt(lngStart), CInt(lngEnd))
         Return strValue

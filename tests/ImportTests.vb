@@ -32,6 +32,12 @@ Public Class ImportTests
         Pick(wizard.QuizTextBox, "Capital of France?") : wizard.QuestionAddedButton.PerformClick()
         Pick(wizard.QuizTextBox, "Lyon") : wizard.AnswerAddedButton.PerformClick()
         Pick(wizard.QuizTextBox, "Paris") : wizard.CorrectAnswerButton.PerformClick()
+        ' The wizard's converter marks each change of bold, turns line breaks into spaces and
+        ' closes the tag that a bold first letter opens.
+        wizard.QuizTextBox.Rtf = "{\rtf1\ansi Capital of {\b France}?\par Paris}"
+        Assert.Equal("Capital of <b>France</b>? Paris", wizard.ConvertToHTML(wizard.QuizTextBox))
+        wizard.QuizTextBox.Rtf = "{\rtf1\ansi {\b Largest planet?}}"
+        Assert.Equal("<Question>Largest planet?</Question>", wizard.ConvertToHTML(wizard.QuizTextBox))
         wizard.Dispose()
 
         Assert.Equal(1, Catcher2)
@@ -54,11 +60,21 @@ Public Class ImportTests
         ImportText = "Largest planet?" : table.btnAddQuestion.PerformClick()
         ImportText = "Mars" : table.btnAddAnswer.PerformClick()
         ImportText = "Jupiter" : table.btnAddCorrectAnswer.PerformClick()
+        table.NextQuestionButton.PerformClick()
+        ImportText = "Smallest planet?" : table.btnAddQuestion.PerformClick()
+        ImportText = "Mercury" : table.btnAddAnswer.PerformClick()
+        ' A correct answer typed as a word in the row's edit form stops the import with a
+        ' message; no row is kept, so the next press imports each row once.
+        table.DataGridView1.Rows(1).Cells("Correct Answer").Value = "first"
+        AnswerNextMessageBox("OK")
+        table.ReturnToQuizButton.PerformClick()
+        Assert.Null(MCQuizObj.m_Question)
+        table.DataGridView1.Rows(1).Cells("Correct Answer").Value = "1"
         table.ReturnToQuizButton.PerformClick()
 
-        Assert.Equal({"Largest planet?"}, MCQuizObj.m_Question)
+        Assert.Equal({"Largest planet?", "Smallest planet?"}, MCQuizObj.m_Question)
         Assert.Equal({"Mars", "Jupiter"}, {MCQuizObj.Answers(0, 0), MCQuizObj.Answers(0, 1)})
-        Assert.Equal({2}, MCQuizObj.m_CorrectAnswer)
+        Assert.Equal({2, 1}, MCQuizObj.m_CorrectAnswer)
         Assert.False(host.Visible)
     End Sub
 
