@@ -170,6 +170,7 @@ Partial Public Class clsMCQuiz
         ' Clears the answer the prompt left in the global FeedBack, which the caller reads as a
         ' failed save when it is True.
         mdlGlobals.FeedBack = False
+        Return True
     End Function
 
     ''' <summary>

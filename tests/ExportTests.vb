@@ -175,6 +175,7 @@ Public Class ExportTests
         Assert.Contains("Capital of France?", Page)
         ' The e-book keeps its pictures beside the page.
         Assert.DoesNotContain("Resources/Images/paris.gif", Page)
+        Assert.True(quiz.SaveAsEBook("Capitals.exe"))
     End Sub
 
     <Fact>
