@@ -79,7 +79,8 @@ Public Class NewMediaForm
 
         '***Toon de COMMON DIALOG-box. Ook eentje per karakter opgeven!***
 
-        ComDiswf.ShowDialog()
+        ' A cancelled dialog keeps the file chosen before.
+        If ComDiswf.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         '***Stel text der txtfilename gelijk aan de naam van de geselecteerde file*** 
         MOVFilename = Namefile
@@ -244,7 +245,7 @@ ICE:
     Function CopyFile(ByVal Source As String, ByVal Destinat As String, Optional ByVal BlockSize As Long = 32765) As Boolean
 
         Dim FI As System.IO.FileInfo = New System.IO.FileInfo(Source)
-        Dim FileLen As Long = CInt(FI.Length)
+        Dim FileLen As Long = FI.Length
         Dim instBytes() As Byte
         Dim countBytes As Integer
         Dim Fs1 As New System.IO.FileStream(Source, System.IO.FileMode.Open, System.IO.FileAccess.Read)

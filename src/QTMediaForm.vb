@@ -61,7 +61,8 @@ Public Class QTMediaForm
         Dim movieFilter As String = "Movie files|*.mov|"
         movieFilter = movieFilter & "All files (*.*)|*.*"
         ComDiswf.Filter = movieFilter
-        ComDiswf.ShowDialog()
+        ' A cancelled dialog keeps the file chosen before.
+        If ComDiswf.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         MOVFilename = Namefile
         MOVFilename = ComDiswf.FileName
@@ -187,8 +188,9 @@ UserCancelsDialog:
         includeMOV = False
         Try
             If Namefile <> "" Then
-                WebBrowser1.Navigate("file://" & Namefile)
+                ' The wait text goes first: setting it after Navigate would cancel the file's load.
                 WebBrowser1.DocumentText = "<html><body>Please wait for the QuickTime plugin and the file you have selected to load ...</body></html> "
+                WebBrowser1.Navigate("file://" & Namefile)
             End If
         Catch ex As Exception
             MsgBox("Unable to open this file! " & ex.Message)
@@ -197,7 +199,7 @@ UserCancelsDialog:
 
     Function CopyFile(ByVal Source As String, ByVal Destinat As String, Optional ByVal BlockSize As Long = 32765) As Boolean
         Dim FromFile As New System.IO.FileInfo(Source)
-        Dim TotalLength As Long = CInt(FromFile.Length)
+        Dim TotalLength As Long = FromFile.Length
         Dim fsin As New System.IO.FileStream(Source, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim fsout As New System.IO.FileStream(Destinat, System.IO.FileMode.Create, System.IO.FileAccess.Write)
 

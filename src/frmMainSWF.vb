@@ -168,7 +168,7 @@ Err_Handler1:
     Public Function CopyFile(ByVal Source As String, ByVal Destinat As String, Optional ByVal BlockSize As Long = 32765) As Boolean
 
         Dim FS1 As New System.IO.FileInfo(Source)
-        Dim FileLen As Long = CInt(FS1.Length)
+        Dim FileLen As Long = FS1.Length
         Dim F1 As New System.IO.FileStream(Source, IO.FileMode.Open, IO.FileAccess.Read)
         Dim F2 As New System.IO.FileStream(Destinat, IO.FileMode.Create, IO.FileAccess.Write)
         Dim ChunkSize As Integer = 1024
